@@ -230,6 +230,7 @@ cmdSyncD_Error:
         Else
             cmdListLabels.Visible = False
         End If
+        cmdGetLicense.Enabled = Not (Valid = "Y" Or Valid = "R")
         ' Show runs before the handlers are wired, so the form is already on screen while they are
         ' added.
         Me.Show()
@@ -263,6 +264,7 @@ cmdSyncD_Error:
                 Next
             End If
         Next
+        GetExample()
 
     End Sub
 

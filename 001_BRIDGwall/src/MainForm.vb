@@ -88,4 +88,78 @@ Partial Friend Class MainForm
     ''' AddHandler, and detached the same way before the field is replaced.
     ''' </summary>
     Private _backgroundworker1 As System.ComponentModel.BackgroundWorker
+
+    ' Set by Dimensions_KeyDown for a key that is not part of a number; Dimensions_KeyPress swallows it.
+    Private nonNumberEntered As Boolean
+
+    Private Sub cmdLoad_Click(sender As Object, e As EventArgs) Handles cmdLoad.Click
+        CommonDialog1Open.InitialDirectory = lbPath.Text
+        CommonDialog1Open.Filter = "Excel Files (*.xlsx)|*.xlsx"
+        If Not (CommonDialog1Open.ShowDialog = System.Windows.Forms.DialogResult.OK) Then Exit Sub
+        MyFile = CommonDialog1Open.FileName
+
+        Loading = True
+        Cursor.Current = Cursors.WaitCursor
+        xlApp = New Excel.Application
+        xlBook = xlApp.Workbooks.Open(MyFile)
+        xlBook.Windows(1).Visible = True
+        lbFilename.Text = IO.Path.GetFileName(MyFile)
+        lbPath.Text = IO.Path.GetDirectoryName(MyFile)
+        DesignType = xlBook.Worksheets("Input").Range("Project").Offset(7, 0).Value
+        LoadGeometry()
+        Loading = False
+    End Sub
+
+    ''' <summary>
+    ''' Once the model version is known, downloads its example zip into the path folder with the
+    ''' File tab's progress bar; the Unzip button shows when the zip is there.
+    ''' </summary>
+    Private Sub GetExample()
+        If ModelVersion = vbNullString Then Exit Sub
+        If IO.File.Exists(FilePath & "\" & "BRIDGwall Example v" & ModelVersion & ".zip") Then
+            cmdUnzip.Visible = True
+            Exit Sub
+        End If
+        ProgressBar1.Visible = True
+        lbProgress.Visible = True
+        MyBytes = 0
+        _backgroundworker1 = New System.ComponentModel.BackgroundWorker With {.WorkerReportsProgress = True}
+        AddHandler _backgroundworker1.DoWork, AddressOf Download_DoWork
+        AddHandler _backgroundworker1.ProgressChanged, AddressOf Download_ProgressChanged
+        AddHandler _backgroundworker1.RunWorkerCompleted, AddressOf Download_Completed
+        _backgroundworker1.RunWorkerAsync()
+    End Sub
+
+    Private Sub Download_DoWork(sender As Object, e As DoWorkEventArgs)
+        Dim Buffer(8191) As Byte, n As Integer
+        Using Response = Net.WebRequest.Create(My.Settings.ModelHost & "BRIDGwall Example v" & ModelVersion & ".zip").GetResponse(),
+              Source = Response.GetResponseStream(),
+              Target = IO.File.Create(FilePath & "\" & "BRIDGwall Example v" & ModelVersion & ".zip")
+            Do
+                n = Source.Read(Buffer, 0, Buffer.Length)
+                If n = 0 Then Exit Do
+                Target.Write(Buffer, 0, n)
+                MyBytes = MyBytes + n
+                If Response.ContentLength > 0 Then _backgroundworker1.ReportProgress(CInt(100 * MyBytes / Response.ContentLength))
+            Loop
+        End Using
+    End Sub
+
+    Private Sub Download_ProgressChanged(sender As Object, e As ProgressChangedEventArgs)
+        ProgressBar1.Value = Math.Min(e.ProgressPercentage, 100)
+    End Sub
+
+    Private Sub Download_Completed(sender As Object, e As RunWorkerCompletedEventArgs)
+        ProgressBar1.Visible = False
+        lbProgress.Visible = False
+        If e.Error Is Nothing And MyBytes > 0 Then
+            cmdUnzip.Visible = True
+        Else
+            Try
+                IO.File.Delete(FilePath & "\" & "BRIDGwall Example v" & ModelVersion & ".zip")
+            Catch ex As Exception
+            End Try
+            MsgBox("BRIDGwall Example v" & ModelVersion & " NOT Downloaded", MsgBoxStyle.Exclamation, "BRIDGwall")
+        End If
+    End Sub
 End Class
