@@ -8,9 +8,9 @@ Partial Friend Class MainForm
 		Dim lName As String
 		On Error GoTo cmdSyncL3_Click_error
 
-		' While cmdSyncL1 is still enabled, the earlier load tab counts as unsynchronized, so
+		' While cmdSyncL2 is still enabled, the Loads 2 tab counts as unsynchronized, so
 		' nothing is written and the worksheet is never unprotected.
-		If cmdSyncL1.Enabled = True Then
+		If cmdSyncL2.Enabled = True Then
             MsgBox("The Loads 2 Tab is Not Synchronized", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "BRIDGwall")
 			SSTab1.SelectedIndex = 3
 			Exit Sub

@@ -315,7 +315,8 @@ Partial Friend Class MainForm
         Toe_Distance_To_Keyed_Footing As Single,
         Ballast_Footing_Width As Single 'Added 12/30/16
 
-        Dim TrialB As Single
+        ' Stays -1 until a trial passes.
+        Dim TrialB As Single = -1
         Dim TrialH As Single
         Dim BWT, Validity As Short
 
@@ -517,7 +518,7 @@ Partial Friend Class MainForm
                     tbW3.Text = Ballast_Footing_Width
                 Else
                     MsgBox("Unable to Optimize", vbInformation, "BRIDGwall")
-                    tbW3.Text = Toe_Width
+                    tbW3.Text = Heel_Width
                 End If
             Else
                 MsgBox("Please Select one of the Optimize Options", vbInformation, "BRIDGwall")

@@ -3,7 +3,8 @@
 Imports System.Collections.Concurrent
 Imports System.Reflection
 Imports System.Threading
-Imports Excel = Microsoft.Office.Interop.Excel
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 Friend Module Harness
     Private ReadOnly Work As New BlockingCollection(Of Action)
@@ -16,6 +17,7 @@ Friend Module Harness
     Private Function StartUi() As Thread
         Dim t As New Thread(
             Sub()
+                SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
                 Dim timer As New System.Windows.Forms.Timer With {.Interval = 40}
                 AddHandler timer.Tick, AddressOf AnswerDialogs
                 timer.Start()
@@ -93,14 +95,87 @@ Friend Module Harness
         Return path
     End Function
 
-    ''' <summary>Starts the program's main window the way Sub Main does, after the licence step.</summary>
-    Public Function StartForm() As MainForm
+    ''' <summary>
+    ''' Starts the program's main window the way Sub Main does: the licence step, then the form.
+    ''' The setup runs between them; tests point the model host at a closed local port.
+    ''' </summary>
+    Public Function StartForm(Optional setup As Action = Nothing, Optional host As String = "http://127.0.0.1:9/") As MainForm
         Dim form As MainForm = Nothing
+        Messages.Clear()
+        Answers.Clear()
+        Global.BRIDGwall.My.MySettings.Default("ModelHost") = host
         OnUi(Sub()
                  GetLicense()
+                 If setup IsNot Nothing Then setup()
                  form = New MainForm()
                  form.Show()
              End Sub)
         Return form
+    End Function
+
+    ''' <summary>The started form with a workbook loaded through cmdLoad and the open dialog.</summary>
+    Public Function LoadedForm(designType As String, Optional setup As Action = Nothing, Optional book As String = Nothing,
+                               Optional host As String = "http://127.0.0.1:9/") As MainForm
+        Dim form = StartForm(setup, host)
+        Answers.Enqueue(If(book, NewWorkbook(designType)))
+        OnUi(Sub() form.cmdLoad.PerformClick())
+        Return form
+    End Function
+
+    ''' <summary>Raises a control's event the way Windows Forms does, through its protected On... method.</summary>
+    Public Sub Raise(control As Control, method As String, args As EventArgs)
+        control.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {args.GetType()}, Nothing).Invoke(control, {args})
+    End Sub
+
+    ''' <summary>Leaves a tab of the tab control, as a user moving into that tab's boxes does.</summary>
+    Public Sub LeaveTab(form As MainForm, index As Integer)
+        form.SSTab1.SelectedIndex = index
+        Raise(form.SSTab1, "OnLostFocus", EventArgs.Empty)
+    End Sub
+
+    ''' <summary>Marks every tab for update, then synchronizes the first count tabs in order.</summary>
+    Public Sub SyncThrough(form As MainForm, count As Integer)
+        LeaveTab(form, 0)
+        Dim buttons = {form.cmdSyncP, form.cmdSyncL1, form.cmdSyncL2, form.cmdSyncL3, form.cmdSyncG, form.cmdSyncD}
+        For i = 0 To count - 1
+            buttons(i).PerformClick()
+        Next
+    End Sub
+
+    ''' <summary>A named cell's value in the loaded workbook.</summary>
+    Public Function Cell(form As MainForm, sheet As String, name As String) As Object
+        Return form.xlBook.Worksheets(sheet).Range(name).Value
+    End Function
+
+    ''' <summary>Changes named cells of a written workbook, as an engineer's edits in Excel would.</summary>
+    Public Sub EditWorkbook(path As String, sheet As String, ParamArray cells As Object())
+        Using wb As New ClosedXML.Excel.XLWorkbook(path)
+            For i = 0 To cells.Length - 1 Step 2
+                wb.Worksheet(sheet).Range(CStr(cells(i))).FirstCell().Value = ClosedXML.Excel.XLCellValue.FromObject(cells(i + 1))
+            Next
+            wb.Save()
+        End Using
+    End Sub
+
+    ''' <summary>What the program wrote to standard output while the action ran.</summary>
+    Public Function Printed(action As Action) As String
+        Dim out As New IO.StringWriter, original = Console.Out
+        Console.SetOut(out)
+        Try
+            action()
+        Finally
+            Console.SetOut(original)
+        End Try
+        Return out.ToString()
+    End Function
+
+    ''' <summary>Starts the stand-in model host on a free local port, serving the folder.</summary>
+    Public Function StartHost(folder As String) As String
+        Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        probe.Start()
+        Dim port = CType(probe.LocalEndpoint, Net.IPEndPoint).Port
+        probe.Stop()
+        ModelHost.Server.Serve(folder, port)
+        Return "http://127.0.0.1:" & port & "/"
     End Function
 End Module

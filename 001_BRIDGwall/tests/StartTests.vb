@@ -1,24 +1,83 @@
 Public Class StartTests
+    Private ReadOnly Settings As Global.BRIDGwall.My.MySettings = Global.BRIDGwall.My.MySettings.Default
+
     <Fact>
-    Public Sub StartShowsLicenceAndPathOnFileTab()
+    Public Sub StartWithoutModelHostIsUnlicensedWithNoModelVersion()
         Dim form = StartForm()
         OnUi(Sub()
                  Assert.Contains("Computer ID: " & Environment.MachineName, form.Label7.Text)
                  Assert.Contains("License Status: Unlicensed", form.Label7.Text)
+                 Assert.DoesNotContain("Expiry Date", form.Label7.Text)
                  Assert.Equal(FilePath & " ", form.lbPath.Text)
+                 Assert.Equal("", ModelVersion)
                  Assert.True(form.cmdGetLicense.Enabled)
-                 form.Hide()
+                 Assert.False(form.cmdListLabels.Visible)
+                 Assert.False(form.cmdUnzip.Visible)
              End Sub)
     End Sub
 
     <Fact>
-    Public Sub Probe()
-        Dim form = StartForm()
-        Harness.Answers.Enqueue(NewWorkbook("Retaining Wall"))
+    Public Sub StartWithModelHostDownloadsTheExampleAndUnzipExtractsIt()
+        Dim pathFolder = NewFolder()
+        Settings.MyFilePath = pathFolder
+        Try
+            Dim form = StartForm(host:=StartHost(NewFolder()))
+            OnUi(Sub()
+                     Assert.Equal("3.0.0", ModelVersion)
+                     Assert.Equal("N", Valid)
+                     Assert.Contains("License Status: Unlicensed", form.Label7.Text)
+                     Assert.True(form.ProgressBar1.Visible)
+                     Assert.True(WaitFor(Function() form.cmdUnzip.Visible))
+                     Assert.False(form.ProgressBar1.Visible)
+                     Assert.True(form.MyBytes > 0)
+                     Dim zip = IO.Path.Combine(pathFolder, "BRIDGwall Example v3.0.0.zip")
+                     IO.File.Move(zip, zip & ".away")
+                     form.cmdUnzip.PerformClick()
+                     Assert.StartsWith("Problem Extracting", Messages.Last())
+                     Assert.True(form.cmdUnzip.Visible)
+                     IO.File.Move(zip & ".away", zip)
+                     form.cmdUnzip.PerformClick()
+                     Assert.True(IO.File.Exists(IO.Path.Combine(pathFolder, "BRIDGwall", "Retaining Wall Example.xlsx")))
+                     Assert.True(IO.File.Exists(IO.Path.Combine(pathFolder, "BRIDGwall", "Abutment Example.xlsx")))
+                     Assert.False(form.cmdUnzip.Visible)
+                     Assert.StartsWith("Unzip Complete", Messages.Last())
+                 End Sub)
+        Finally
+            Settings.MyFilePath = ""
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FailedDownloadSaysSo()
+        Dim form = StartForm(Sub()
+                                 FilePath = IO.Path.Combine(NewFolder(), "missing")
+                                 ModelVersion = "9.9.9"
+                             End Sub)
         OnUi(Sub()
-                 form.cmdLoad.PerformClick()
-                 Assert.Equal("Loaded", form.FileStatus)
-                 Assert.Equal("x", form.tbY1.Text & "|" & form.tbW1.Text & "|" & form.lbType.Text & "|" & form.tbD11.Text & "|" & form.tbB101.Text)
+                 Assert.True(WaitFor(Function() Messages.Count > 0))
+                 Assert.Equal("BRIDGwall Example v9.9.9 NOT Downloaded", Messages.Single())
+                 Assert.False(form.cmdUnzip.Visible)
+                 Assert.False(form.ProgressBar1.Visible)
              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DefaultStoresTheLoadedFolderForTheNextStartAndCancelStoresNothing()
+        Dim book = NewWorkbook("Retaining Wall")
+        Dim form = LoadedForm("Retaining Wall", book:=book)
+        Try
+            OnUi(Sub()
+                     Answers.Enqueue(DialogResult.Cancel)
+                     form.cmdPath.PerformClick()
+                     Assert.Equal("", Settings.MyFilePath)
+                     form.cmdPath.PerformClick()
+                     Assert.Equal(IO.Path.GetDirectoryName(book), Settings.MyFilePath)
+                     GetLicense()
+                     Assert.Equal(IO.Path.GetDirectoryName(book), FilePath)
+                 End Sub)
+        Finally
+            Settings.MyFilePath = ""
+            Settings.Save()
+        End Try
     End Sub
 End Class

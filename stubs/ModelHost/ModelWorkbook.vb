@@ -69,9 +69,10 @@ Public Module ModelWorkbook
             Down(wk2, "TCCx", 21, {0}, 2)
             Defaults(wk2, "AASHTOdef", 8, {1.0, 1.5, 0.9, 1.0, 1.35, 0.9, 1.25, 0.9, Nothing, 1.35, 1.0, Nothing, 1.5, 0.75, 1.75, 1.0, 1.0})
             Defaults(wk2, "CHBDCdef", 12, {1.0, 1.25, 0.8, 1.0, 1.25, 0.5, 1.1, 0.95, 0.9, 1.25, 0.8, 0.8, 1.25, 0.8, 1.7, 1.1, 0.9})
-            ' 7 when the trial footing passes: toe >= 0.1 H and toe + base + heel >= 0.5 H, H = Y1 + Y2.
+            ' 7 when the trial footing passes: toe >= 0.1 H, toe + base + heel >= 0.5 H and the SLS
+            ' bearing capacity (kPa) >= 10 H, H = Y1 + Y2.
             Down(wk2, "Optimize", 24, {Nothing}, 2)
-            wk2.Cell(24, 2).FormulaA1 = "IF(AND(ROUND(Input!D15-0.1*(Input!D12+Input!D13),6)>=0,ROUND(Input!D15+Input!D16+Input!D17-0.5*(Input!D12+Input!D13),6)>=0),7,0)"
+            wk2.Cell(24, 2).FormulaA1 = "IF(AND(ROUND(Input!D15-0.1*(Input!D12+Input!D13),6)>=0,ROUND(Input!D15+Input!D16+Input!D17-0.5*(Input!D12+Input!D13),6)>=0,Input!D100>=10*(Input!D12+Input!D13)),7,0)"
             Down(wk2, "VBlabel", 1, {"Name"}, 20, True)
             DesignSide(wk2)
             DesignSide(wb.Worksheets.Add("WK5"))

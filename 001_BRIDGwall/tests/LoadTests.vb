@@ -1,0 +1,72 @@
+Public Class LoadTests
+    <Fact>
+    Public Sub RetainingWallFillsEveryTab()
+        Dim book = NewWorkbook("Retaining Wall")
+        Dim form = LoadedForm("Retaining Wall", book:=book)
+        OnUi(Sub()
+                 Assert.Equal("Loaded", form.FileStatus)
+                 Assert.Equal("Retaining Wall Example.xlsx", form.lbFilename.Text)
+                 Assert.Equal(IO.Path.GetDirectoryName(book), form.lbPath.Text)
+                 Assert.Equal("Example Retaining Wall", form.tbProject0.Text)
+                 Assert.Equal("Retaining Wall", form.lbProject6.Text)
+                 Assert.Equal("CHBDC", form.cbCode.Text)
+                 Assert.True(form.obMetric.Checked)
+                 Assert.Equal("Wall Rotation (degrees): ", form.Label21.Text)
+                 Assert.Equal("30", form.tbB41.Text)
+                 Assert.Equal("23.5", form.tbDensity.Text)
+                 Assert.False(form.tbG01.Visible)
+                 Assert.Equal("1.25", form.tbI32a.Text)
+                 Assert.Equal("1.1", form.tbI39a.Text)
+                 Assert.Equal("Cantilever", form.lbType.Text)
+                 Assert.Equal("0.200", form.tbW5.Text)
+                 Assert.Equal("10", form.tbG2.Text)
+                 Assert.Equal("50", form.tbD11.Text)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AbutmentFillsItsOwnBoxes()
+        Dim form = LoadedForm("Abutment")
+        OnUi(Sub()
+                 Assert.Equal("Abutment", form.lbProject6.Text)
+                 Assert.Equal("Road Top to Abutment Top (m): ", form.Label21.Text)
+                 Assert.Equal("0.5", form.tbB51.Text)
+                 Assert.Equal("Yes", form.comboL61.Text)
+                 Assert.Equal("100", form.tbL11.Text)
+                 Assert.Equal("35", form.tbL122.Text)
+                 Assert.Equal("0.9", form.tbW6.Text)
+                 Assert.Equal("12", form.tbG1.Text)
+                 Assert.Equal("20", form.tbPD22.Text)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CancelLoadsNothing()
+        Dim form = StartForm()
+        OnUi(Sub()
+                 Answers.Enqueue(Nothing)
+                 form.cmdLoad.PerformClick()
+                 Assert.Equal("", form.FileStatus)
+                 Assert.Null(form.xlBook)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub UnlicensedFixesWallHeightAndBearingsAndLicensedReadsTheWorkbook()
+        Dim unlicensed = LoadedForm("Abutment")
+        OnUi(Sub()
+                 Assert.Equal("3.0", unlicensed.tbY1.Text)
+                 Assert.False(unlicensed.tbY1.Enabled)
+                 Assert.Equal("450", unlicensed.tbB62.Text)
+                 Assert.Equal("350", unlicensed.tbB101.Text)
+                 Assert.False(unlicensed.tbB101.Enabled)
+             End Sub)
+        Dim licensed = LoadedForm("Abutment", Sub() Valid = "Y")
+        OnUi(Sub()
+                 Assert.Equal("4", licensed.tbY1.Text)
+                 Assert.True(licensed.tbY1.Enabled)
+                 Assert.Equal("500", licensed.tbB62.Text)
+                 Assert.Equal("300", licensed.tbB101.Text)
+             End Sub)
+    End Sub
+End Class
