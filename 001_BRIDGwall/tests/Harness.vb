@@ -133,12 +133,22 @@ Friend Module Harness
         Raise(form.SSTab1, "OnLostFocus", EventArgs.Empty)
     End Sub
 
+    ''' <summary>Shows the tab that holds the button, then clicks it, as a user does.</summary>
+    Public Sub Press(button As Button)
+        Dim page As Control = button
+        While Not TypeOf page Is TabPage
+            page = page.Parent
+        End While
+        CType(page.Parent, TabControl).SelectedTab = CType(page, TabPage)
+        button.PerformClick()
+    End Sub
+
     ''' <summary>Marks every tab for update, then synchronizes the first count tabs in order.</summary>
     Public Sub SyncThrough(form As MainForm, count As Integer)
         LeaveTab(form, 0)
         Dim buttons = {form.cmdSyncP, form.cmdSyncL1, form.cmdSyncL2, form.cmdSyncL3, form.cmdSyncG, form.cmdSyncD}
         For i = 0 To count - 1
-            buttons(i).PerformClick()
+            Press(buttons(i))
         Next
     End Sub
 
