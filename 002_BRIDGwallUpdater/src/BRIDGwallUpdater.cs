@@ -154,7 +154,7 @@ namespace BRIDGwallUpdater
             Client.DownloadFileCompleted += new AsyncCompletedEventHandler(Client_DownloadCompleted);
             ProgressBar1.Visible = true;
             lbProgress.Visible = true;
-            var Url = @"https://updates.example/updates/BRIDGwall.exe";
+            var Url = My.MySettingsProperty.Settings.UpdateUrl;
             Client.Headers.Add("User-Agent", "Mozilla/4.0 (compatible; MSIE 8.0)");
             Client.DownloadFileAsync(new Uri(Url), "BRIDGwall.exe");
         }
@@ -183,6 +183,10 @@ namespace BRIDGwallUpdater
             lbProgress.Visible = false;
             if (e.Error == null && !e.Cancelled && MyBytes > 0L)
             {
+                if (Environment.OSVersion.Platform == PlatformID.Unix)
+                {
+                    chmod("BRIDGwall.exe", 0x1ED); // rwxr-xr-x: Mono starts only a file marked executable
+                }
                 Interaction.Shell(@"BRIDGwall.exe", AppWinStyle.NormalFocus);
                 Close();
                 Microsoft.VisualBasic.CompilerServices.ProjectData.EndApp();
@@ -196,6 +200,9 @@ namespace BRIDGwallUpdater
             Interaction.MsgBox(sMsg, MsgBoxStyle.Information, "BRIDGwallUpdater");
 
         }
+
+        [System.Runtime.InteropServices.DllImport("libc")]
+        private static extern int chmod(string path, uint mode);
 
         // exit button
         [MethodImpl(MethodImplOptions.NoInlining | MethodImplOptions.NoOptimization)]
