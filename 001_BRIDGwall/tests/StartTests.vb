@@ -1,3 +1,5 @@
+Imports System.Diagnostics
+
 Public Class StartTests
     Private ReadOnly Settings As Global.BRIDGwall.My.MySettings = Global.BRIDGwall.My.MySettings.Default
 
@@ -79,5 +81,22 @@ Public Class StartTests
             Settings.MyFilePath = ""
             Settings.Save()
         End Try
+    End Sub
+End Class
+
+Public Class CloseTests
+    <Fact>
+    Public Sub ClosingTheWindowLetsExcelGoAndEndsTheProgram()
+        Dim exe = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "BRIDGwall.Tests.exe")
+        Dim start As New ProcessStartInfo("mono", """" & exe & """ """ & NewWorkbook("Retaining Wall") & """") With {
+            .UseShellExecute = False, .RedirectStandardOutput = True}
+        Using child = Process.Start(start)
+            Dim output = child.StandardOutput.ReadToEnd()
+            Assert.True(child.WaitForExit(60000))
+            Assert.Contains("Window: BRIDGwall v3.0.0.1 / Northwind Structural Software Inc.", output)
+            Assert.Contains("License Status: Unlicensed", output)
+            Assert.Contains("Excel UserControl: False", output)
+            Assert.Equal(0, child.ExitCode)
+        End Using
     End Sub
 End Class
