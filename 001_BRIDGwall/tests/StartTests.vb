@@ -19,6 +19,14 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub ExpiryDateShowsOnlyWhileValid()
+        Dim valid = StartForm(Sub() ExpDate = Today.AddDays(30))
+        OnUi(Sub() Assert.Contains("Expiry Date: " & Today.AddDays(30), valid.Label7.Text))
+        Dim expired = StartForm(Sub() ExpDate = Today.AddDays(-1))
+        OnUi(Sub() Assert.DoesNotContain("Expiry Date", expired.Label7.Text))
+    End Sub
+
+    <Fact>
     Public Sub StartWithModelHostDownloadsTheExampleAndUnzipExtractsIt()
         Dim pathFolder = NewFolder()
         Settings.MyFilePath = pathFolder
