@@ -116,7 +116,7 @@ Partial Friend Class MainForm
     ''' </summary>
     Private Sub GetExample()
         If ModelVersion = vbNullString Then Exit Sub
-        If IO.File.Exists(FilePath & "\" & "BRIDGwall Example v" & ModelVersion & ".zip") Then
+        If IO.File.Exists(ExampleZip()) Then
             cmdUnzip.Visible = True
             Exit Sub
         End If
@@ -130,11 +130,16 @@ Partial Friend Class MainForm
         _backgroundworker1.RunWorkerAsync()
     End Sub
 
+    ''' <summary>The example zip for ModelVersion in the path folder, the file cmdUnzip extracts.</summary>
+    Private Function ExampleZip() As String
+        Return FilePath & "\" & "BRIDGwall Example v" & ModelVersion & ".zip"
+    End Function
+
     Private Sub Download_DoWork(sender As Object, e As DoWorkEventArgs)
         Dim Buffer(8191) As Byte, n As Integer
         Using Response = Net.WebRequest.Create(My.Settings.ModelHost & "BRIDGwall Example v" & ModelVersion & ".zip").GetResponse(),
               Source = Response.GetResponseStream(),
-              Target = IO.File.Create(FilePath & "\" & "BRIDGwall Example v" & ModelVersion & ".zip")
+              Target = IO.File.Create(ExampleZip())
             Do
                 n = Source.Read(Buffer, 0, Buffer.Length)
                 If n = 0 Then Exit Do
@@ -156,7 +161,7 @@ Partial Friend Class MainForm
             cmdUnzip.Visible = True
         Else
             Try
-                IO.File.Delete(FilePath & "\" & "BRIDGwall Example v" & ModelVersion & ".zip")
+                IO.File.Delete(ExampleZip())
             Catch ex As Exception
             End Try
             MsgBox("BRIDGwall Example v" & ModelVersion & " NOT Downloaded", MsgBoxStyle.Exclamation, "BRIDGwall")
