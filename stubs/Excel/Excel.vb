@@ -257,9 +257,9 @@ Public Class Worksheet
                           If(TypeOf ps.Zoom Is Boolean, ", fit " & CStr(ps.FitToPagesWide) & " page wide", ", zoom " & CStr(ps.Zoom)) &
                           If(ps.BlackAndWhite, ", black and white", ", colour"))
         Dim area = If(ps.PrintArea = "", Sheet.RangeUsed(), Sheet.Range(ps.PrintArea.Replace("$", "")))
+        Book.Recalculate()
         If area IsNot Nothing Then
             For Each row In area.Rows()
-                Book.Recalculate()
                 Console.WriteLine(String.Join(vbTab, row.Cells().Select(Function(c) c.GetFormattedString())))
             Next
         End If
