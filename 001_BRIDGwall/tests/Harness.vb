@@ -82,6 +82,19 @@ Friend Module Harness
     End Sub
 
     ''' <summary>A new folder for one test.</summary>
+    ''' <summary>The program started through its Sub Main in a child process (Child.vb); returns what it printed.</summary>
+    Public Function StartChild(ParamArray args As String()) As String
+        Dim exe = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "BRIDGwall.Tests.exe")
+        Dim start As New Diagnostics.ProcessStartInfo("mono", """" & exe & """ """ & String.Join(""" """, args) & """") With {
+            .UseShellExecute = False, .RedirectStandardOutput = True}
+        Using child = Diagnostics.Process.Start(start)
+            Dim output = child.StandardOutput.ReadToEnd()
+            Assert.True(child.WaitForExit(60000))
+            Assert.Equal(0, child.ExitCode)
+            Return output
+        End Using
+    End Function
+
     Public Function NewFolder() As String
         Dim path = IO.Path.Combine(IO.Path.GetTempPath(), "bw-" & IO.Path.GetRandomFileName())
         IO.Directory.CreateDirectory(path)

@@ -1,5 +1,3 @@
-Imports System.Diagnostics
-
 Public Class StartTests
     Private ReadOnly Settings As Global.BRIDGwall.My.MySettings = Global.BRIDGwall.My.MySettings.Default
 
@@ -73,38 +71,25 @@ Public Class StartTests
 
     <Fact>
     Public Sub DefaultStoresTheLoadedFolderForTheNextStartAndCancelStoresNothing()
-        Dim book = NewWorkbook("Retaining Wall")
-        Dim form = LoadedForm("Retaining Wall", book:=book)
-        Try
-            OnUi(Sub()
-                     Answers.Enqueue(DialogResult.Cancel)
-                     form.cmdPath.PerformClick()
-                     Assert.Equal("", Settings.MyFilePath)
-                     form.cmdPath.PerformClick()
-                     Assert.Equal(IO.Path.GetDirectoryName(book), Settings.MyFilePath)
-                     GetLicense()
-                     Assert.Equal(IO.Path.GetDirectoryName(book), FilePath)
-                 End Sub)
-        Finally
-            Settings.MyFilePath = ""
-            Settings.Save()
-        End Try
+        Dim form = LoadedForm("Retaining Wall")
+        OnUi(Sub()
+                 Answers.Enqueue(DialogResult.Cancel)
+                 form.cmdPath.PerformClick()
+                 Assert.Equal("", Settings.MyFilePath)
+             End Sub)
+        ' A new start reads the setting back from disk: both starts run through Sub Main.
+        Dim folder = NewFolder()
+        StartChild(NewWorkbook("Retaining Wall"), folder)
+        Assert.Contains("Path: " & folder & " ", StartChild(NewWorkbook("Retaining Wall")))
     End Sub
 End Class
 
 Public Class CloseTests
     <Fact>
     Public Sub ClosingTheWindowLetsExcelGoAndEndsTheProgram()
-        Dim exe = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "BRIDGwall.Tests.exe")
-        Dim start As New ProcessStartInfo("mono", """" & exe & """ """ & NewWorkbook("Retaining Wall") & """") With {
-            .UseShellExecute = False, .RedirectStandardOutput = True}
-        Using child = Process.Start(start)
-            Dim output = child.StandardOutput.ReadToEnd()
-            Assert.True(child.WaitForExit(60000))
-            Assert.Contains("Window: BRIDGwall v3.0.0.1 / Northwind Structural Software Inc.", output)
-            Assert.Contains("License Status: Unlicensed", output)
-            Assert.Contains("Excel UserControl: False", output)
-            Assert.Equal(0, child.ExitCode)
-        End Using
+        Dim output = StartChild(NewWorkbook("Retaining Wall"))
+        Assert.Contains("Window: BRIDGwall v3.0.0.1 / Northwind Structural Software Inc.", output)
+        Assert.Contains("License Status: Unlicensed", output)
+        Assert.Contains("Excel UserControl: False", output)
     End Sub
 End Class
