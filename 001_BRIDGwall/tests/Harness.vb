@@ -81,7 +81,6 @@ Friend Module Harness
         Next
     End Sub
 
-    ''' <summary>A new folder for one test.</summary>
     ''' <summary>The program started through its Sub Main in a child process (Child.vb); returns what it printed.</summary>
     Public Function StartChild(ParamArray args As String()) As String
         Dim exe = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "BRIDGwall.Tests.exe")
@@ -95,6 +94,7 @@ Friend Module Harness
         End Using
     End Function
 
+    ''' <summary>A new folder for one test.</summary>
     Public Function NewFolder() As String
         Dim path = IO.Path.Combine(IO.Path.GetTempPath(), "bw-" & IO.Path.GetRandomFileName())
         IO.Directory.CreateDirectory(path)

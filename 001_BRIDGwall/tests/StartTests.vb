@@ -79,8 +79,9 @@ Public Class StartTests
              End Sub)
         ' A new start reads the setting back from disk: both starts run through Sub Main.
         Dim folder = NewFolder()
-        StartChild(NewWorkbook("Retaining Wall"), folder)
-        Assert.Contains("Path: " & folder & " ", StartChild(NewWorkbook("Retaining Wall")))
+        Dim book = NewWorkbook("Retaining Wall")
+        StartChild(book, folder)
+        Assert.Contains("Path: " & folder & " ", StartChild(book))
     End Sub
 End Class
 
