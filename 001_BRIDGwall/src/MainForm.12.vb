@@ -217,7 +217,7 @@ cmdSyncD_Error:
         buf1 = buf1 & "License Status: " & RegStatus
         Label7.Text = buf1
         FileStatus = ""
-        lbPath.Text = FilePath & " "
+        lbPath.Text = FilePath
         Me.AcceptButton = cmdLoad
         MainLocation = Me.DesktopLocation
         SSTab1.SelectedIndex = 0

@@ -8,7 +8,7 @@ Public Class StartTests
                  Assert.Contains("Computer ID: " & Environment.MachineName, form.Label7.Text)
                  Assert.Contains("License Status: Unlicensed", form.Label7.Text)
                  Assert.DoesNotContain("Expiry Date", form.Label7.Text)
-                 Assert.Equal(FilePath & " ", form.lbPath.Text)
+                 Assert.Equal(FilePath, form.lbPath.Text)
                  Assert.Equal("", ModelVersion)
                  Assert.True(form.cmdGetLicense.Enabled)
                  Assert.False(form.cmdListLabels.Visible)
@@ -81,7 +81,7 @@ Public Class StartTests
         Dim folder = NewFolder()
         Dim book = NewWorkbook("Retaining Wall")
         StartChild(book, folder)
-        Assert.Contains("Path: " & folder & " ", StartChild(book))
+        Assert.Contains("Path: " & folder & Environment.NewLine, StartChild(book))
     End Sub
 End Class
 
