@@ -48,7 +48,7 @@ Public Class ImportTests
     Public Sub OlderImportKeepsWhatItLacks()
         Dim loaded = NewWorkbook("Retaining Wall")
         EditWorkbook(loaded, "Input", "SlidingC2", 5)
-        Dim import = NewWorkbook("Retaining Wall", "1.3.0")
+        Dim import = NewWorkbook("Retaining Wall", "1.2.6")
         EditWorkbook(import, "Input", "D9", "OHBDC", "EarthOverMax", 2.0)
         Dim form = Imported("Retaining Wall", import, loaded)
         OnUi(Sub()
@@ -56,6 +56,22 @@ Public Class ImportTests
                  Assert.Contains("Old Workbook does not include Loads 2 Tab values", Messages)
                  Assert.Equal(5.0, Cell(form, "Input", "SlidingC2"))
                  Assert.Equal(1.25, Cell(form, "Input", "EarthOverMax"))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ImportOfAWorkbookLackingARangeSaysSoAndGivesTheFormBack()
+        Dim import = NewWorkbook("Retaining Wall")
+        Using wb As New ClosedXML.Excel.XLWorkbook(import)
+            wb.DefinedNames.Delete("ShearC")
+            wb.Save()
+        End Using
+        Dim form = Imported("Retaining Wall", import)
+        OnUi(Sub()
+                 Assert.StartsWith("File NOT Imported", Messages.Last())
+                 Assert.True(form.Enabled)
+                 Assert.Equal("Loaded", form.FileStatus)
+                 Assert.True(form.xlBook.Worksheets("Input").ProtectContents)
              End Sub)
     End Sub
 

@@ -42,6 +42,10 @@ Public Class Application
     Public Function InchesToPoints(Inches As Double) As Double
         Return Inches * 72
     End Function
+
+    ''' <summary>Ends Excel. The stand-in runs inside the caller's process, so there is no Excel process to end.</summary>
+    Public Sub Quit()
+    End Sub
 End Class
 
 Public Class Workbooks
