@@ -17,6 +17,8 @@ Partial Friend Class MainForm
         On Error GoTo -1
 
         wk2 = xlBook.Worksheets("WK2")
+        ' The values are rescaled below only when the click changes the units the Units cell holds.
+        Dim Rescale As Boolean = (wk2("Units").Value = 1) <> obMetric.Checked
         ' WK2 is protected, so it is unlocked only to write the Units cell. The same password must
         ' be used to protect it again below.
         wk2.Unprotect("X1ol0O{Abz2TdQ%72mD")
@@ -116,12 +118,13 @@ Partial Friend Class MainForm
         End If
 
         Dim TempDesignCode As String
-        ' Values are rescaled only when a file is loaded. Each field is multiplied by a factor
-        ' from column E, at a row offset below Units that is chosen per quantity group. For
-        ' example, a factor of 2.5 turns "4" into "10.000". Val gives 0 for blank or non-numeric
+        ' Values are rescaled only when a file is loaded and the units change. Each field is
+        ' multiplied by a factor from column E, at a row offset below Units that is chosen per
+        ' quantity group.
+        ' For example, a factor of 2.5 turns "4" into "10.000". Val gives 0 for blank or non-numeric
         ' text, so such fields become "0.000". Each switch rounds to three decimals, so switching
         ' back and forth may not restore the exact entries.
-        If FileStatus = "Loaded" Then
+        If FileStatus = "Loaded" And Rescale Then
             ' ctlText is Decimal, so every factor cell read into it must hold a number.
             ctlText = wk2("Units").Offset(3, 4).Value
             If obImperial.Checked Then

@@ -5,6 +5,8 @@ Public Class UnitsCodeTests
     Public Sub ImperialRescalesRelabelsAndSwapsSheetsAndMetricRestoresThem()
         Dim form = LoadedForm("Abutment")
         OnUi(Sub()
+                 form.obMetric.PerformClick()
+                 Assert.Equal("0.8", form.tbY2.Text)
                  form.obImperial.PerformClick()
                  Assert.Null(Cell(form, "WK2", "Units"))
                  Assert.Equal("Wall Height (ft):", form.Label33.Text)
