@@ -460,6 +460,8 @@ Partial Friend Class MainForm
                         End If
 
                     Catch caught As Exception
+                        Optimizing = False
+                        Show()
                         MsgBox("Oh-Oh - Optimize()", MsgBoxStyle.Critical, "BRIDGwall")
                         Exit Sub
 

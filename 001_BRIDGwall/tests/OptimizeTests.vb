@@ -65,6 +65,30 @@ Public Class OptimizeTests
         Assert.Equal("Unable to Optimize", Optimized(form, form.rbFixToe))
         Assert.Equal("0.8", form.tbW1.Text)
         Assert.Equal("0", form.tbW3.Text)
+        ' So too with toe and heel free, which clears both boxes (a lower wall keeps the search
+        ' short), and for a gravity abutment.
+        Dim free = LoadedForm("Retaining Wall", Sub() Valid = "Y")
+        OnUi(Sub() free.tbB101.Text = "5")
+        Assert.Equal("Unable to Optimize", Optimized(free, free.rbFixNone, Sub() free.tbY1.Text = "0.4"))
+        Assert.Equal("0", free.tbW1.Text)
+        Assert.Equal("0", free.tbW3.Text)
+        Dim abutment = LoadedForm("Abutment", Sub() Valid = "Y")
+        OnUi(Sub()
+                 abutment.tbB31.Text = "10"
+                 abutment.tbB101.Text = "20"
+             End Sub)
+        Assert.Equal("Unable to Optimize", Optimized(abutment, Nothing))
+        Assert.Equal("1", abutment.tbW1.Text)
+    End Sub
+
+    <Fact>
+    Public Sub AResultCellWithoutANumberStopsTheSearchAndShowsTheFormAgain()
+        Dim book = NewWorkbook("Retaining Wall")
+        EditWorkbook(book, "WK2", "Optimize", "n/a")
+        Dim form = LoadedForm("Retaining Wall", book:=book)
+        Assert.Equal("Oh-Oh - Optimize()", Optimized(form, form.rbFixHeel, Sub() form.tbW3.Text = "0.5"))
+        Assert.True(form.Visible)
+        Assert.False(form.Optimizing)
     End Sub
 
     <Fact>
