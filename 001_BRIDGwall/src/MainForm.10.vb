@@ -119,7 +119,7 @@ Partial Friend Class MainForm
 		' On success the button is disabled, which marks this tab as synchronized, and the user
 		' moves on to tab 5.
 		If I3Error = True Then
-			lbL3Status.Text = lName
+			lbL3Status.Text = ErrMsg
 		Else
 			cmdSyncL3.Enabled = False
 			lbL3Status.Text = ""

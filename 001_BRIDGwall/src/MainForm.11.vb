@@ -211,10 +211,12 @@ ErrorHandler:
 		wi.Protect("SHEET_PASSWORD")
 	End Sub
 	''' <summary>
-	''' Shows EM and always returns True, so the caller can keep an error flag.
+	''' Shows EM, keeps it in ErrMsg for the status label and always returns True, so the caller
+	''' can keep an error flag.
 	''' </summary>
 	Public Function SyncDError(ByVal EM As String) As Boolean
 		MsgBox(EM, MsgBoxStyle.Exclamation, "BRIDGwall")
+		ErrMsg = EM
 		SyncDError = True
 	End Function
 End Class

@@ -155,9 +155,8 @@ Partial Friend Class MainForm
         End If
 
         If Errors Then
-            ' msg is reassigned before every check, so this shows the text of the last check
-            ' reached, not necessarily the check that failed.
-            lbDStatus.Text = msg
+            ' This shows the text of the last check that failed.
+            lbDStatus.Text = ErrMsg
         Else
             ' Disabling the button marks these loads as synchronized, the same way cmdSyncG marks
             ' geometry.

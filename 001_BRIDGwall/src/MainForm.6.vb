@@ -494,10 +494,11 @@ Errorhandler:
   End Sub
 
   ''' <summary>
-  ''' Always returns True after showing the message.
+  ''' Always returns True after showing the message and keeping it in ErrMsg for the status label.
   ''' </summary>
   Public Function SyncPError(ByVal EM As String) As Boolean
     MsgBox(EM, 48, "BRIDGwall")
+    ErrMsg = EM
     Return True
   End Function
 

@@ -287,7 +287,7 @@ Partial Friend Class MainForm
 		End If
 		'
 		If ErrFlag Then
-			lbpStatus.Text = Message
+			lbpStatus.Text = ErrMsg
 		Else
 			' On success the button is disabled and the user is moved to tab index 2.
 			cmdSyncP.Enabled = False

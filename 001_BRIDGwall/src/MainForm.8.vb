@@ -10,10 +10,11 @@ Partial Class MainForm
 
     ''' <summary>
     ''' This always returns True, so the caller records a failure by assignment. The box appears at
-    ''' once, so one click can show several messages.
+    ''' once, so one click can show several messages. ErrMsg keeps the message for the status label.
     ''' </summary>
     Public Function SyncL1Error(EM As String) As Boolean
         MsgBox(EM, MsgBoxStyle.Exclamation, "BRIDGwall")
+        ErrMsg = EM
         Return True
 
     End Function
@@ -209,7 +210,7 @@ Partial Class MainForm
         ' On success, disabling the sync button marks this tab as synchronized. The Properties tab
         ' is tested for the same signal above.
         If error1 = True Then
-            lbL1Status.Text = EM
+            lbL1Status.Text = ErrMsg
         Else
             cmdSyncL1.Enabled = False
             lbL1Status.Text = ""
@@ -247,10 +248,12 @@ ReprotectSheet:
     End Sub
 
     ''' <summary>
-    ''' This appends " Is INVALID", so callers pass only the field name.
+    ''' This appends " Is INVALID", so callers pass only the field name, which ErrMsg keeps for the
+    ''' status label.
     ''' </summary>
     Public Function SyncL2Error(EM As String) As Boolean
         MsgBox(EM & " Is INVALID", MsgBoxStyle.Exclamation, "BRIDGwall")
+        ErrMsg = EM
         Return True
 
     End Function

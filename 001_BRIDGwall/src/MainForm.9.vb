@@ -207,10 +207,10 @@ Partial Friend Class MainForm
             L2Error = SyncL1Error(L2Message)
         End If
 
-        ' On failure the status label shows the last message assigned, and the sync button stays
-        ' enabled.
+        ' On failure the status label shows the message of the last check that failed, and the sync
+        ' button stays enabled.
         If L2Error = True Then
-            lbL2Status.Text = L2Message
+            lbL2Status.Text = ErrMsg
         Else
             ' Disabling the button marks this tab as accepted, the same signal the Loads 1 guard
             ' tests.
