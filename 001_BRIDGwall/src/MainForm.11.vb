@@ -121,8 +121,10 @@ Partial Friend Class MainForm
 			Message1 = lbError.Text
 			cmdok = SyncGError(Message1)
 		End If
-		' Picks the sheet that holds the "Incline" range for this design type.
+		' Picks the sheet that holds the "Incline" range for this design type. WK2 is protected
+		' again before wk2 moves to WK5.
 		If DesignType = "Retaining Wall" Then
+			wk2.Protect("SHEET_PASSWORD")
 			wk2 = xlBook.Worksheets("WK5")
 			wk2.Unprotect("SHEET_PASSWORD")
 		Else

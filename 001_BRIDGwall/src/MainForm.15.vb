@@ -108,7 +108,7 @@ Partial Friend Class MainForm
 
                 If X4 < 0 Or X4 > 10 Then Message = "Invalid Wall Width at Bearing Seat"
 
-                If X5 < 0 Or X5 > 10 Then Message = "Invalid Wall Offset at Bearing Seat"
+                If X5 - X1 < 0 Or X5 - X1 > 10 Then Message = "Invalid Wall Offset at Bearing Seat"
 
                 If X6 < 0 Or X6 > 10 Then Message = "Invalid Bearing Seat Width"
 
@@ -118,7 +118,7 @@ Partial Friend Class MainForm
 
                 If X4 < 0 Or X4 > 10 Then Message = "Invalid Wall Width at Top"
 
-                If X5 < 0 Or X5 > 10 Then Message = "Invalid Wall Offset at Top of Wall"
+                If X5 - X1 < 0 Or X5 - X1 > 10 Then Message = "Invalid Wall Offset at Top of Wall"
 
                 If X6 < 0 Or X6 > 10 Then Message = "Invalid Keyed Footing Width"
 
@@ -278,12 +278,12 @@ Partial Friend Class MainForm
                 End If
             End If
 
-            ' Graphics from CreateGraphics must be disposed here, while pe.Graphics belongs to the
-            ' Paint event.
-            grfx.Dispose()
-
         Catch ex As Exception
             MsgBox(ex.ToString, vbInformation)
+        Finally
+            ' Graphics from CreateGraphics must be disposed here, while pe.Graphics belongs to the
+            ' Paint event.
+            If grfx IsNot pe.Graphics Then grfx.Dispose()
         End Try
 
 

@@ -10,7 +10,7 @@ Partial Friend Class MainForm
     ''' metric and "Design1_" for AASHTO imperial.
     ''' </summary>
     Private Sub ShowHideSheets()
-        Dim pm_style As String = ""
+        Dim pm_style As String = DesignCode
         Dim pm_setting As String
         ' Any state other than Metric checked counts as Imperial.
         If obMetric.Checked Then pm_setting = "Metric" Else pm_setting = "Imperial"

@@ -157,6 +157,7 @@ namespace BRIDGwallUpdater
             var Url = My.MySettingsProperty.Settings.UpdateUrl;
             Client.Headers.Add("User-Agent", "Mozilla/4.0 (compatible; MSIE 8.0)");
             Client.DownloadFileAsync(new Uri(Url), "BRIDGwall.exe");
+            cmdUpdate.Enabled = false; // one download at a time; a failed one enables it again
         }
 
         // get file transfer in progress
@@ -193,6 +194,7 @@ namespace BRIDGwallUpdater
             }
             else
             {
+                cmdUpdate.Enabled = true;
                 sMsg = "File NOT Downloaded";
                 sMsg = sMsg + "\rcheck internet connection or call support (555-0100)";
             }
