@@ -155,8 +155,8 @@ Partial Friend Class MainForm
         End If
 
         If Errors Then
-            ' This shows the text of the last check that failed.
-            lbDStatus.Text = ErrMsg
+            ' This shows the text of the last check that failed; Me. reaches past the local errMsg.
+            lbDStatus.Text = Me.ErrMsg
         Else
             ' Disabling the button marks these loads as synchronized, the same way cmdSyncG marks
             ' geometry.
