@@ -190,7 +190,7 @@ Partial Class MainForm
     ''' <summary>
     ''' This runs on Validated, so it fires after focus leaves the box, not on every keystroke.
     ''' </summary>
-    Private Sub tbB31_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tbB31.Validated
+    Private Sub tbB31_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tbB31.Validated
         If DesignType = "Abutment" Then
             ' Val returns 0 for empty or non-numeric text, so such input is reported as a
             ' cantilever design.
@@ -230,7 +230,7 @@ Partial Class MainForm
     ''' Writes each label's name and text to WK2 below the "VBlabel" anchor; the anchor row itself
     ''' is never written because cnt is increased before each write.
     ''' </summary>
-    Private Sub cmdListLables_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdListLabels.Click
+    Private Sub cmdListLabels_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdListLabels.Click
         Dim cnt As Short
         cnt = 0
         wk2 = xlBook.Worksheets("WK2")

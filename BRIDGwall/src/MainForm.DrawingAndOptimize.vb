@@ -4,7 +4,7 @@ Imports System.Math
 Partial Friend Class MainForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub cmdOptions_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdTutorial.Click
+    Private Sub cmdTutorial_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdTutorial.Click
         System.Diagnostics.Process.Start("http://www.example-engineering.example/BRIDGwall.htm")
 
     End Sub

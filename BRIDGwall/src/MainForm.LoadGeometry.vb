@@ -40,7 +40,7 @@ Partial Class MainForm
 
         ' Called directly after the unit button is set. The handler must accept Nothing for sender
         ' and e.
-        Units_CheckedChanged(Nothing, Nothing)
+        Units_Click(Nothing, Nothing)
 
         If DesignType = "Abutment" Then
             tbL11.Text = wi.Range("SLS").Value

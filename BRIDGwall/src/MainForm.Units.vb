@@ -11,7 +11,7 @@ Partial Friend Class MainForm
     ''' the Labels sheet, rescales the loaded values by the WK2 factors, and shows the sheet set for
     ''' the chosen units.
     ''' </summary>
-    Private Sub Units_CheckedChanged(sender As Object, e As EventArgs) Handles obImperial.Click, obMetric.Click
+    Private Sub Units_Click(sender As Object, e As EventArgs) Handles obImperial.Click, obMetric.Click
         Dim Vi As Short
         Dim ct As Short = 0
         On Error GoTo -1
