@@ -53,7 +53,7 @@ Partial Friend Class MainForm
         grfx = pe.Graphics
         Dim X1, Y1, X2, Y2, X3, Y3, X4, X7, X5, Y5, X6, XTotal, RatioX, RatioY, RatioOne, XMargin, YMargin As Single
         Dim Message As String = ""
-        Dim lbName As String, FontSize, R As Single
+        Dim R As Single
         Dim z() As Single = New Single(2) {}
         Dim xx() As Single = New Single(6) {}
         Dim yy() As Single = New Single(6) {}
@@ -69,8 +69,6 @@ Partial Friend Class MainForm
         Else
             lbSyncStatus.Text = ""
         End If
-
-            lbName = sender.Name
 
             ' Val returns 0 for text it cannot read, so a blank box reads as 0 and passes any
             ' check that allows 0.
@@ -309,22 +307,17 @@ Partial Friend Class MainForm
         Toe_Width As Single,
         Heel_Width As Single,
         Thickness As Single,
-        Key_Depth As Single,
-        Ballast_Depth As Single,
         Keyed_Footing_Width As Single,
-        Toe_Distance_To_Keyed_Footing As Single,
         Ballast_Footing_Width As Single 'Added 12/30/16
 
         ' Stays -1 until a trial passes.
         Dim TrialB As Single = -1
-        Dim TrialH As Single
-        Dim BWT, Validity As Short
+        Dim Validity As Short
 
-        Dim WB As Single, WH As Single, BTEMP As Single, Trial As Single
-        Dim TEMPLATE As String
+        Dim trial As Single
         Dim Message As String = ""
 
-        Dim trialT As Single
+        Dim TrialT As Single
 
         ' While Optimizing is True, the key, focus and paint handlers return at once, so cell
         ' writes and Hide/Show cannot trigger a nested redraw or block typed input.
@@ -340,7 +333,6 @@ Partial Friend Class MainForm
 
         Toe_Width = Val(tbW1.Text)
         Heel_Width = Val(tbW3.Text)
-        Key_Depth = Val(tbW2.Text)
         Thickness = Val(tbY1.Text) + Val(tbY2.Text) + Val(tbY3.Text)
         '-------------------------
         Ballast_Width = Thickness * 2 'least width

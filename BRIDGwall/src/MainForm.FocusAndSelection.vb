@@ -19,8 +19,7 @@ Partial Friend Class MainForm
         If Not Loading Then
             ' A SelectedIndex of -1 (no tab) or 7 and above matches no branch, so nothing is
             ' marked.
-            Dim SelectedTab As String = CStr(SSTab1.SelectedIndex)
-            If (Val(SelectedTab) = 0 Or Val(SelectedTab) = 1) And FileStatus = "Loaded" Then
+            If (SSTab1.SelectedIndex = 0 Or SSTab1.SelectedIndex = 1) And FileStatus = "Loaded" Then
                 'update all sections
                 lbpStatus.Text = "Click to Update " & lbFilename.Text
                 cmdSyncP.Enabled = True
@@ -34,7 +33,7 @@ Partial Friend Class MainForm
                 cmdSyncG.Enabled = True
                 lbDStatus.Text = "Click to Update " & lbFilename.Text
                 cmdSyncD.Enabled = True
-            ElseIf Val(SelectedTab) = 2 And FileStatus = "Loaded" Then
+            ElseIf SSTab1.SelectedIndex = 2 And FileStatus = "Loaded" Then
                 'update all guideline location sections
                 lbL1Status.Text = "Click to Update " & lbFilename.Text
                 cmdSyncL1.Enabled = True
@@ -46,7 +45,7 @@ Partial Friend Class MainForm
                 cmdSyncG.Enabled = True
                 lbDStatus.Text = "Click to Update " & lbFilename.Text
                 cmdSyncD.Enabled = True
-            ElseIf Val(SelectedTab) = 3 And FileStatus = "Loaded" Then
+            ElseIf SSTab1.SelectedIndex = 3 And FileStatus = "Loaded" Then
                 'update Location 2,3 sections
                 lbL2Status.Text = "Click to Update " & lbFilename.Text
                 cmdSyncL2.Enabled = True
@@ -56,7 +55,7 @@ Partial Friend Class MainForm
                 cmdSyncG.Enabled = True
                 lbDStatus.Text = "Click to Update " & lbFilename.Text
                 cmdSyncD.Enabled = True
-            ElseIf Val(SelectedTab) = 4 And FileStatus = "Loaded" Then
+            ElseIf SSTab1.SelectedIndex = 4 And FileStatus = "Loaded" Then
                 'update Location 3 sections
                 lbL3Status.Text = "Click to Update " & lbFilename.Text
                 cmdSyncL3.Enabled = True
@@ -64,13 +63,13 @@ Partial Friend Class MainForm
                 cmdSyncG.Enabled = True
                 lbDStatus.Text = "Click to Update " & lbFilename.Text
                 cmdSyncD.Enabled = True
-            ElseIf Val(SelectedTab) = 5 And FileStatus = "Loaded" Then
+            ElseIf SSTab1.SelectedIndex = 5 And FileStatus = "Loaded" Then
                 'update Girts and Doors
                 lbGStatus.Text = "Click to Update " & lbFilename.Text
                 cmdSyncG.Enabled = True
                 lbDStatus.Text = "Click to Update " & lbFilename.Text
                 cmdSyncD.Enabled = True
-            ElseIf Val(SelectedTab) = 6 And FileStatus = "Loaded" Then
+            ElseIf SSTab1.SelectedIndex = 6 And FileStatus = "Loaded" Then
                 'update Doors
                 lbDStatus.Text = "Click to Update " & lbFilename.Text
                 cmdSyncD.Enabled = True

@@ -6,7 +6,6 @@ Partial Class MainForm
 
     Private Sub LoadGeometry()
 
-        Dim errSource As String = ""
         ' Turns off any active error handler, so a missing sheet or named range raises an error to
         ' the caller.
         On Error GoTo 0

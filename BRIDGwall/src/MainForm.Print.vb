@@ -272,9 +272,7 @@ Errorhandler:
   End Sub
 
   Private Sub cmdPrint_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdPrint.Click
-    Dim A As Short = 0
     Dim C As String = ""
-    Dim C1 As String = ""
 
     On Error GoTo Errorhandler
     Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
@@ -427,7 +425,6 @@ Errorhandler:
 Errorhandler:
     Me.Show()
     Cursor.Current = System.Windows.Forms.Cursors.Default
-    Dim messageTitle As Integer = Err.Number
     Call MsgBox("Error Number " & Err.Number & " " & Err.Description, 48, "BRIDGwall")
   End Sub
 

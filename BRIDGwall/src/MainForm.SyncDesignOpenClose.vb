@@ -202,10 +202,7 @@ cmdSyncD_Error:
     End Sub
     Private Sub Form1_Load(eventSender As Object, eventArgs As EventArgs) Handles MyBase.Load
 
-        Dim i As Short
         Dim buf1 As String
-
-        i = 0
 
         buf1 = "Northwind Structural Software Inc." & vbCr & vbCr
         buf1 = buf1 & "Computer ID: " & SerialNum & vbCr
@@ -233,7 +230,6 @@ cmdSyncD_Error:
         ' Show runs before the handlers are wired, so the form is already on screen while they are
         ' added.
         Me.Show()
-        Dim thisName As String
 
         'Adds Enter and Click handlers to the textboxes on each tab and inside their group boxes
 
@@ -243,20 +239,15 @@ cmdSyncD_Error:
             If TypeOf ctl Is TabPage Then
                 For Each ctl1 As Control In ctl.Controls
                     If TypeOf (ctl1) Is TextBox Then
-                        Dim tStr As Control
-                        tStr = CType(ctl1, Control)
-                        AddHandler tStr.Enter, AddressOf Me.AutoSelectEnter
-                        AddHandler tStr.Click, AddressOf Me.AutoSelectClick
+                        AddHandler ctl1.Enter, AddressOf Me.AutoSelectEnter
+                        AddHandler ctl1.Click, AddressOf Me.AutoSelectClick
 
                     End If
                     If TypeOf (ctl1) Is GroupBox Then
                         For Each ctl2 As Control In ctl1.Controls
                             If TypeOf (ctl2) Is TextBox Then
-                                Dim tStr As Control
-                                thisName = ctl2.Name
-                                tStr = CType(ctl2, Control)
-                                AddHandler tStr.Enter, AddressOf Me.AutoSelectEnter
-                                AddHandler tStr.Click, AddressOf Me.AutoSelectClick
+                                AddHandler ctl2.Enter, AddressOf Me.AutoSelectEnter
+                                AddHandler ctl2.Click, AddressOf Me.AutoSelectClick
                             End If
                         Next
                     End If

@@ -248,7 +248,7 @@ myErr:
             ' Any other error ends the whole application after showing the error number and
             ' description.
             Case Else
-                EM = "Error Number (cmdSyncI) " & CStr(Err.Number) & " " & Err.Description
+                EM = "Error Number (cmdSyncI) " & Err.Number & " " & Err.Description
                 EM = EM & vbCr & "BRIDGwall will now End"
                 MsgBox(EM, MsgBoxStyle.Exclamation, "BRIDGwall")
                 End

@@ -34,8 +34,6 @@ Partial Friend Class MainForm
 		Dim BackfillDens1 As Single
 		Dim ClrCnt As Single
 		Dim WallHt As Single
-		Dim tbB71Valb As Single 'must handle blank text boxes
-		Dim tbB81Valb As Single
 		Dim LenFormat As String
 		If obImperial.Checked = True Then
 			LenFormat = "####0.000"
@@ -116,8 +114,6 @@ Partial Friend Class MainForm
 				Message2 = Message2 & vbCr & "from blank to 0"
 				MsgBox(Message2, MsgBoxStyle.Exclamation, "BRIDGwall")
 			End If
-			tbB71Valb = Val(tbB71.Text)
-			tbB81Valb = Val(tbB81.Text)
 			Message = "Slope of Backfill Must Be >= 0"
 			If (IsNumeric(tbB71.Text) = False And tbB71.Text <> "" Or Val(tbB71.Text) < 0) Then ErrFlag = SyncPError(Message)
 			wi.Range("Backfill1").Offset(4, 0).Value = Format(Val(tbB71.Text), "####0.0")

@@ -37,7 +37,6 @@ Partial Friend Class MainForm
         Dim VBtext As String
         Dim ctlText As Decimal
         Dim ctlRow As System.Windows.Forms.Label
-        Dim ctlNme As String = "VBlabel"
         ' Vi is the column offset from the control-name column on Labels: 1 holds metric text, 2
         ' holds imperial text.
         If obMetric.Checked Then
@@ -157,7 +156,6 @@ Partial Friend Class MainForm
             tbp.Text = Format(Val(tbp.Text) * ctlText, UseFormat)
 
             'Analysis
-            Dim UnitName As String = wk2("Units").Offset(9, 4).Value
             ' Group using the factor at offset 9: unfactored Fs/Fh results and the GL depths.
             ctlText = wk2("Units").Offset(9, 4).Value
 
