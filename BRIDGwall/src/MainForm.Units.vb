@@ -1,5 +1,4 @@
 Imports System.Net.Mail
-Imports Microsoft.Office.Core
 Imports Microsoft.Office.Interop
 Imports Microsoft.Office.Interop.Excel
 
