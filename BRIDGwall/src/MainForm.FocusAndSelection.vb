@@ -107,24 +107,23 @@ Partial Friend Class MainForm
 
     Private Sub cmdHelpP1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim Msg As String
-        ' Chr(13) breaks the lines of the message box.
-        Msg = "Click a Member Name/Length Box to select it and Show the Actions Dialog:" & Chr(13)
-        Msg = Msg & "    -the Load button loads the Section Properties of the selected Member" & Chr(13)
-        Msg = Msg & "    -the Synchronize button loads these Properties and Synchronizes the Section" & Chr(13)
-        Msg = Msg & "    -the Modify button shows the Modify Properties Dialog (see below)" & Chr(13)
-        Msg = Msg & "    -the Cancel button does what all Cancel buttons do" & Chr(13) & Chr(13)
-        Msg = Msg & "The Modify Properties Dialog is used to Change the following:" & Chr(13)
-        Msg = Msg & "   - Section Number of Member selected may be changed to: " & Chr(13)
-        Msg = Msg & "        - New: the first available unused Section Number" & Chr(13)
-        Msg = Msg & "        - Current: the number of the Current Section (the one now displayed)" & Chr(13)
-        Msg = Msg & "        - Other: any existing Section Number (subject to Grouping rules)" & Chr(13)
-        Msg = Msg & "   - Length of selected Member" & Chr(13)
-        Msg = Msg & "   - Profile of the Span of the Member selected" & Chr(13)
-        Msg = Msg & "   - Number of Members in this Span" & Chr(13) & Chr(13)
-        Msg = Msg & "   Only 1 change at a time is allowed" & Chr(13) & Chr(13)
-        Msg = Msg & "All Members using the Current Section properties are displayed with a Black border" & Chr(13)
-        Msg = Msg & "Synchronized Sections are shown in Black Type" & Chr(13)
-        Msg = Msg & "Sections Not Synchronized are shown in Crimson Type" & Chr(13)
+        Msg = "Click a Member Name/Length Box to select it and Show the Actions Dialog:" & vbCr
+        Msg = Msg & "    -the Load button loads the Section Properties of the selected Member" & vbCr
+        Msg = Msg & "    -the Synchronize button loads these Properties and Synchronizes the Section" & vbCr
+        Msg = Msg & "    -the Modify button shows the Modify Properties Dialog (see below)" & vbCr
+        Msg = Msg & "    -the Cancel button does what all Cancel buttons do" & vbCr & vbCr
+        Msg = Msg & "The Modify Properties Dialog is used to Change the following:" & vbCr
+        Msg = Msg & "   - Section Number of Member selected may be changed to: " & vbCr
+        Msg = Msg & "        - New: the first available unused Section Number" & vbCr
+        Msg = Msg & "        - Current: the number of the Current Section (the one now displayed)" & vbCr
+        Msg = Msg & "        - Other: any existing Section Number (subject to Grouping rules)" & vbCr
+        Msg = Msg & "   - Length of selected Member" & vbCr
+        Msg = Msg & "   - Profile of the Span of the Member selected" & vbCr
+        Msg = Msg & "   - Number of Members in this Span" & vbCr & vbCr
+        Msg = Msg & "   Only 1 change at a time is allowed" & vbCr & vbCr
+        Msg = Msg & "All Members using the Current Section properties are displayed with a Black border" & vbCr
+        Msg = Msg & "Synchronized Sections are shown in Black Type" & vbCr
+        Msg = Msg & "Sections Not Synchronized are shown in Crimson Type" & vbCr
         Msg = Msg & "All Sections must be Synchronized to Continue"
         MsgBox(Msg, MsgBoxStyle.Information, "BRIDGwall")
     End Sub

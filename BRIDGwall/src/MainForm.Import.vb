@@ -29,7 +29,7 @@ Partial Friend Class MainForm
         If ModelVersion = vbNullString Then
             ' An empty ModelVersion is treated as no server connection.
             msg = "Connection with modelhost.example NOT Made"
-            msg = msg & Chr(13) & "Import NOT Allowed"
+            msg = msg & vbCr & "Import NOT Allowed"
             Call MsgBox(msg, MsgBoxStyle.Exclamation, "BRIDGwall")
             Exit Sub
         End If
@@ -328,7 +328,7 @@ Partial Friend Class MainForm
             ' model, its sheets are protected again, and Finally gives the form back.
             wi.Protect("<sheet-password>")
             wk2.Protect("<sheet-password>")
-            Call MsgBox("File NOT Imported" & Chr(13) & ex.Message, MsgBoxStyle.Exclamation, "BRIDGwall")
+            Call MsgBox("File NOT Imported" & vbCr & ex.Message, MsgBoxStyle.Exclamation, "BRIDGwall")
             Exit Sub
         Finally
             ' With UserControl off, the Excel instance that opened the import can close once its
@@ -352,7 +352,7 @@ Partial Friend Class MainForm
             Cursor.Current = System.Windows.Forms.Cursors.Default
         End Try
         msg = "File Imported - All Tabs Must be Synchronized to Finalize"
-        msg = msg & Chr(13) & "Rename with Excel SaveAs before Closing if Required"
+        msg = msg & vbCr & "Rename with Excel SaveAs before Closing if Required"
         Call MsgBox(msg, MsgBoxStyle.Information, "BRIDGwall")
 
     End Sub

@@ -61,7 +61,7 @@ Partial Friend Class MainForm
     With xlBook.ActiveSheet.PageSetup
       .PrintArea = "A1:J45"
       .CenterHeader = MyBook
-      .LeftFooter = "&F" & Chr(13) & FilePath
+      .LeftFooter = "&F" & vbCr & FilePath
       .RightFooter = ""
       .RightMargin = ExcelGlobal_definst.Application.InchesToPoints(0.5)
       .TopMargin = ExcelGlobal_definst.Application.InchesToPoints(1.25)
@@ -164,9 +164,9 @@ Partial Friend Class MainForm
 
     With ws.PageSetup
       .PrintArea = MyRange
-      .LeftHeader = Center & Chr(10) & LHead3 & Chr(10) & Right
-      .CenterHeader = Chr(10) & LHead1 & Chr(10) & LHead2
-      .RightHeader = "Northfield Engineering Inc." & Chr(10) & "555-555-0199" & Chr(10) & LicText
+      .LeftHeader = Center & vbLf & LHead3 & vbLf & Right
+      .CenterHeader = vbLf & LHead1 & vbLf & LHead2
+      .RightHeader = "Northfield Engineering Inc." & vbLf & "555-555-0199" & vbLf & LicText
       ' &10 and &12 set the font size. &F, &D, &P and &N insert the file name, date, page number
       ' and page count.
       .LeftFooter = "&10" & "&F"
@@ -241,11 +241,11 @@ Partial Friend Class MainForm
 Errorhandler:
     Select Case Err.Number
       Case 440
-        Call MsgBox("User Cancelled Anaysis Macro", 48, "BRIDGwall")
+        Call MsgBox("User Cancelled Anaysis Macro", MsgBoxStyle.Exclamation, "BRIDGwall")
       Case 1004
-        Call MsgBox("User Cancelled Output Macro", 48, "BRIDGwall")
+        Call MsgBox("User Cancelled Output Macro", MsgBoxStyle.Exclamation, "BRIDGwall")
       Case Else
-        Call MsgBox("Error Number " & Err.Number & " " & Err.Description, 48, "BRIDGwall")
+        Call MsgBox("Error Number " & Err.Number & " " & Err.Description, MsgBoxStyle.Exclamation, "BRIDGwall")
     End Select
 
   End Sub
@@ -255,15 +255,12 @@ Errorhandler:
   End Sub
 
   Private Sub cmdPath_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdPath.Click
-    Dim A As Short
     Dim Msg As String
     Msg = "Press OK to Change Default Path to:"
-    Msg = Msg & Chr(13) & lbPath.Text
+    Msg = Msg & vbCr & lbPath.Text
 
-    ' Style 1 gives OK/Cancel buttons. A return of 1 means OK, and only then is the path saved to
-    ' user settings.
-    A = MsgBox(Msg, 1, "BRIDGwall")
-    If A = 1 Then
+    ' Only OK saves the path to user settings.
+    If MsgBox(Msg, MsgBoxStyle.OkCancel, "BRIDGwall") = MsgBoxResult.Ok Then
       FilePath = lbPath.Text
       My.Settings.MyFilePath = FilePath
       My.Settings.Save()
@@ -425,7 +422,7 @@ Errorhandler:
 Errorhandler:
     Me.Show()
     Cursor.Current = System.Windows.Forms.Cursors.Default
-    Call MsgBox("Error Number " & Err.Number & " " & Err.Description, 48, "BRIDGwall")
+    Call MsgBox("Error Number " & Err.Number & " " & Err.Description, MsgBoxStyle.Exclamation, "BRIDGwall")
   End Sub
 
   Private Sub PrintSheet(ByVal MyProject As String, ByVal Sheet As String)
@@ -494,7 +491,7 @@ Errorhandler:
   ''' Always returns True after showing the message and keeping it in ErrMsg for the status label.
   ''' </summary>
   Public Function SyncPError(ByVal EM As String) As Boolean
-    MsgBox(EM, 48, "BRIDGwall")
+    MsgBox(EM, MsgBoxStyle.Exclamation, "BRIDGwall")
     ErrMsg = EM
     Return True
   End Function
