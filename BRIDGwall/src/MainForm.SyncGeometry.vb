@@ -6,8 +6,8 @@ Partial Friend Class MainForm
 	Inherits System.Windows.Forms.Form
 	
 	Private Sub cmdSyncG_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdSyncG.Click
-		Dim F38A, ft, fv, H38A As Single
-		Dim cmdok As Boolean
+		Dim WaterHt, MinFooting, WallHt, WallRot As Single
+		Dim GError As Boolean
 		Dim Message1 As String
 		Dim Format1 As String
 		On Error GoTo ErrorHandler
@@ -27,16 +27,16 @@ Partial Friend Class MainForm
 		End If
 		
 		Message1 = "Wall Height is INVALID"
-		' Failed checks do not stop the run. Every value is still written, and cmdok only decides
+		' Failed checks do not stop the run. Every value is still written, and GError only decides
 		' the final branch. Val gives 0 for non-numeric text, so such text fails any "<= 0" test.
-		If Val(tbY1.Text) * 1 <= 0 Then cmdok = SyncGError(Message1)
+		If Val(tbY1.Text) * 1 <= 0 Then GError = SyncGError(Message1)
 		wi.Range("Dimensions").Value = Format(Val(tbY1.Text), Format1)
 		wi.Range("Dimensions").Offset(1, 0).Value = Format(Val(tbY2.Text), Format1)
 		wi.Range("Dimensions").Offset(2, 0).Value = Format(Val(tbY3.Text), Format1)
 		wi.Range("Dimensions").Offset(3, 0).Value = Format(Val(tbW1.Text), Format1)
 		
 		Message1 = "Wall Width at Base is INVALID"
-		If Val(tbW2.Text) * 1 <= 0 Then cmdok = SyncGError(Message1)
+		If Val(tbW2.Text) * 1 <= 0 Then GError = SyncGError(Message1)
 		wi.Range("Dimensions").Offset(4, 0).Value = Format(Val(tbW2.Text), Format1)
 		
 		If lbType.Text = "Cantilever" Then
@@ -44,7 +44,7 @@ Partial Friend Class MainForm
 			If (cbOptimize.Checked And (rbFixNone.Checked Or rbFixToe.Checked)) Then
 			ElseIf (Not IsNumeric(tbW3.Text) And tbW3.Text <> "") Or Val(tbW3.Text) <= 0 Then
 				Message1 = "Heel Width Must Be > 0"
-				cmdok = SyncGError(Message1)
+				GError = SyncGError(Message1)
 			End If
 		End If
 		wi.Range("Dimensions").Offset(5, 0).Value = Format(Val(tbW3.Text), Format1)
@@ -54,7 +54,7 @@ Partial Friend Class MainForm
 		
 		If Not IsNumeric(tbG2.Text) Or Val(tbG2.Text) < 1 Then
 			Message1 = "Length of Footing Must be >= 1.0"
-			cmdok = SyncGError(Message1)
+			GError = SyncGError(Message1)
 		End If
 		wk2.Range("LenF").Value = Format(Val(tbG2.Text), Format1)
 		
@@ -63,40 +63,40 @@ Partial Friend Class MainForm
 			' entered.
 			wi.Range("Dimensions").Offset(8, 0).Value = Format(Val(tbW4.Text) - Val(tbW6.Text), Format1)
 			Message1 = "Wall Width at Bearing Seat is INVALID"
-			If Val(tbW4.Text) * 1 <= 0 Then cmdok = SyncGError(Message1)
+			If Val(tbW4.Text) * 1 <= 0 Then GError = SyncGError(Message1)
 			wi.Range("Dimensions").Offset(6, 0).Value = Format(Val(tbW4.Text), Format1)
 			Message1 = "Length of Abutment Must be >= 1.0"
-			If Not IsNumeric(tbG1.Text) Or Val(tbG1.Text) < 1 Then cmdok = SyncGError(Message1)
+			If Not IsNumeric(tbG1.Text) Or Val(tbG1.Text) < 1 Then GError = SyncGError(Message1)
 			' The raw text is stored here, not a formatted number.
 			wk2.Range("LenA").Value = tbG1.Text
 			Message1 = "Skew of Abutment Must be >= 0.0"
-			If (Not IsNumeric(tbG3.Text) And tbG3.Text <> "") Or Val(tbG3.Text) < 0 Then cmdok = SyncGError(Message1)
+			If (Not IsNumeric(tbG3.Text) And tbG3.Text <> "") Or Val(tbG3.Text) < 0 Then GError = SyncGError(Message1)
 			wk2.Range("SkewA").Value = tbG3.Text
 			Message1 = "Bearing C/L Must Be >= 0.0 And <= Wall Width at Bearing Seat"
 			' This error goes through SyncL1Error, not SyncGError.
-			If (Not IsNumeric(tbp.Text) And tbp.Text <> "") Or Val(tbp.Text) < 0 Or Val(tbp.Text) > Val(tbW4.Text) Then cmdok = SyncL1Error(Message1)
+			If (Not IsNumeric(tbp.Text) And tbp.Text <> "") Or Val(tbp.Text) < 0 Or Val(tbp.Text) > Val(tbW4.Text) Then GError = SyncL1Error(Message1)
 			wi.Range("Dimensions").Offset(9, 0).Value = Format(Val(tbp.Text), Format1)
 		Else
 			wi.Range("Dimensions").Offset(8, 0).Value = Format(Val(tbW6.Text), Format1)
 			Message1 = "Wall Width at Top is INVALID"
-			If Val(tbW4.Text) * 1 <= 0 Then cmdok = SyncGError(Message1)
+			If Val(tbW4.Text) * 1 <= 0 Then GError = SyncGError(Message1)
 			wi.Range("Dimensions").Offset(6, 0).Value = Format(Val(tbW4.Text), Format1)
-			F38A = CSng(Val(tbB61.Text)) 'water table height
-			fv = CSng(Val(tbY1.Text) + Val(tbY2.Text)) 'depth of wall and footing
-			H38A = CSng(Val(tbB51.Text)) 'wall rotation
+			WaterHt = Val(tbB61.Text) 'water table height
+			WallHt = Val(tbY1.Text) + Val(tbY2.Text) 'depth of wall and footing
+			WallRot = Val(tbB51.Text) 'wall rotation
 			If Val(tbW3.Text) > 0 Then
 				' The rotation is in degrees and is converted to radians here. Example: a depth of
 				' 10 and a rotation of 60 give a limit of 5.000. With no heel (tbW3 <= 0), the
 				' full depth is the limit.
-				If F38A > fv * Cos(H38A * 2 * PI / 360) Then
+				If WaterHt > WallHt * Cos(WallRot * 2 * PI / 360) Then
 					Message1 = "Water Table Height Must Not Exceed"
-					Message1 = Message1 & " (Wall Height + Footing Depth) * cos(Wall Rotation) " & "(" & Format(fv * Cos(H38A * 2 * PI / 360), Format1) & ")"
-					cmdok = SyncGError(Message1)
+					Message1 = Message1 & " (Wall Height + Footing Depth) * cos(Wall Rotation) " & "(" & Format(WallHt * Cos(WallRot * 2 * PI / 360), Format1) & ")"
+					GError = SyncGError(Message1)
 				End If
 			Else
-				If F38A > fv Then
-					Message1 = "Water Table Height Must Not Exceed Wall Height + Footing Depth" & " (" & Format(fv, Format1) & ")"
-					cmdok = SyncGError(Message1)
+				If WaterHt > WallHt Then
+					Message1 = "Water Table Height Must Not Exceed Wall Height + Footing Depth" & " (" & Format(WallHt, Format1) & ")"
+					GError = SyncGError(Message1)
 				End If
 			End If
 			
@@ -105,13 +105,13 @@ Partial Friend Class MainForm
 				' Offset 9 receives whichever applies.
 				If Not IsNumeric(tbG1.Text) Or Val(tbG1.Text) < 0 Then
 					Message1 = "Distance from toe to Shear Key Must be >= 0"
-					cmdok = SyncGError(Message1)
+					GError = SyncGError(Message1)
 				End If
 				' Example: a distance of 2 plus a key of 1 exceeds a footing of 1 + 1 + 0.5 and is
 				' rejected.
 				If Val(tbG1.Text) + Val(tbW6.Text) > Val(tbW1.Text) + Val(tbW2.Text) + Val(tbW3.Text) Then
 					Message1 = "Distance from toe to Shear Key + Shear Key Width must be <= Footing Width"
-					cmdok = SyncGError(Message1)
+					GError = SyncGError(Message1)
 				End If
 			End If
 			
@@ -119,7 +119,7 @@ Partial Friend Class MainForm
 		End If
 		If lbError.Text <> "" Then
 			Message1 = lbError.Text
-			cmdok = SyncGError(Message1)
+			GError = SyncGError(Message1)
 		End If
 		' Picks the sheet that holds the "Incline" range for this design type. WK2 is protected
 		' again before wk2 moves to WK5.
@@ -133,7 +133,7 @@ Partial Friend Class MainForm
 		End If
 		' This is read before the flag cells are written and is the minimum footing length tested
 		' below.
-		ft = wk2.Range("Incline").Value
+		MinFooting = wk2.Range("Incline").Value
 		If cbGeo1.Checked Then
 			' Each flag is 1 when checked and an empty cell when not.
 			wk2.Range("Incline").Offset(2, 5).Value = 1
@@ -164,9 +164,9 @@ Partial Friend Class MainForm
 			' be synchronised again.
 			tbB22.Text = Val(tbY1.Text) + Val(tbY2.Text)
 			SSTab1.SelectTab("Loads1Tab")
-		ElseIf Val(tbG2.Text) < ft Then
-			MsgBox("Length of Footing must be > or = B' (" & ft & ")", MsgBoxStyle.Exclamation, "BRIDGwall")
-		ElseIf cmdok Then
+		ElseIf Val(tbG2.Text) < MinFooting Then
+			MsgBox("Length of Footing must be > or = B' (" & MinFooting & ")", MsgBoxStyle.Exclamation, "BRIDGwall")
+		ElseIf GError Then
 			lbGStatus.Text = ErrMsg
 		Else
 			If cbOptimize.Checked Then

@@ -31,8 +31,8 @@ Partial Friend Class MainForm
 		wi.Range("Project").Offset(8, 0).Value = cbCode.Text
 		'
 		'Wall Backfill
-		Dim BackfillDens1 As Single
-		Dim ClrCnt As Single
+		Dim WaterHt As Single
+		Dim WallRot As Single
 		Dim WallHt As Single
 		Dim LenFormat As String
 		If obImperial.Checked = True Then
@@ -137,41 +137,40 @@ Partial Friend Class MainForm
 			' This notice appears on every run, whichever model applies.
 			MsgBox(Message2, MsgBoxStyle.Exclamation, "BRIDGwall")
 			'
-			BackfillDens1 = Val(tbB61.Text)
+			WaterHt = Val(tbB61.Text)
 			WallHt = Val(tbY1.Text) + Val(tbY2.Text)
-			ClrCnt = Val(tbB51.Text) 'wall rotation
+			WallRot = Val(tbB51.Text) 'wall rotation
 			'
 			If obImperial.Checked = True Then
 				' The saturated density minimum is only enforced when a water table height is
 				' given.
 				Message = "Saturated Backfill Density Must Be > 0.062428"
-				If BackfillDens1 > 0 And Val(tbB21.Text) < 0.062428 Then ErrFlag = SyncPError(Message)
+				If WaterHt > 0 And Val(tbB21.Text) < 0.062428 Then ErrFlag = SyncPError(Message)
 			Else
 				Message = "Saturated Backfill Density Must Be > 9.81"
-				If BackfillDens1 > 0 And Val(tbB21.Text) < 9.81 Then ErrFlag = SyncPError(Message)
+				If WaterHt > 0 And Val(tbB21.Text) < 9.81 Then ErrFlag = SyncPError(Message)
 			End If
 			'
 			Message = "Water Table Height is INVALID"
 			If (IsNumeric(tbB61.Text) = False And tbB61.Text <> "" Or Val(tbB61.Text) < 0) Then ErrFlag = SyncPError(Message)
 			wi.Range("Backfill1").Offset(2, 0).Value = Format(Val(tbB61.Text), LenFormat)
-			' BackfillDens1 holds the tbB61 water table height here. Rotation is converted from
-			' degrees to radians. For example, a wall height of 6.000 at 10 degrees gives a limit
-			' of 6 * cos(10°) = 5.909.
-			If BackfillDens1 > WallHt * Math.Cos(ClrCnt * 2 * Math.PI / 360) Then
+			' Rotation is converted from degrees to radians. For example, a wall height of 6.000 at 10
+			' degrees gives a limit of 6 * cos(10°) = 5.909.
+			If WaterHt > WallHt * Math.Cos(WallRot * 2 * Math.PI / 360) Then
 				Message = "Water Table Height Must Not Exceed"
-				Message = Message & vbCr & "(Wall Height + Footing Depth) * cos(Wall Rotation) (" & Format(WallHt * Math.Cos(ClrCnt * 2 * Math.PI / 360), LenFormat) & ")"
+				Message = Message & vbCr & "(Wall Height + Footing Depth) * cos(Wall Rotation) (" & Format(WallHt * Math.Cos(WallRot * 2 * Math.PI / 360), LenFormat) & ")"
 				ErrFlag = SyncPError(Message)
 			End If
 			' Water table height and saturated density must both be zero or both be positive. This
 			' block and the next check each direction.
-			If BackfillDens1 > 0 Then
+			If WaterHt > 0 Then
 				If Val(tbB21.Text) = 0 Then
 					Message = "Water Table Height is > 0 therefore"
 					Message = Message & vbCr & "Saturated Backfill Density Must Be > 0"
 					ErrFlag = SyncPError(Message)
 				End If
 			End If
-			If Val(tbB21.Text) > 0 And BackfillDens1 = 0 Then
+			If Val(tbB21.Text) > 0 And WaterHt = 0 Then
 				Message = "Saturated Backfill Density is > 0 therefore"
 				Message = Message & vbCr & "Water Table Height Must Be > 0"
 				ErrFlag = SyncPError(Message)
