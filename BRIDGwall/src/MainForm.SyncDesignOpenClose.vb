@@ -29,7 +29,7 @@ Partial Friend Class MainForm
             wk2.Unprotect("<SHEET-PASSWORD>")
         End If
 
-        Dim msg, errMsg, fmt As String
+        Dim msg, ErrorMessage, fmt As String
 
         If obImperial.Checked Then
             fmt = "####0.000"
@@ -155,8 +155,8 @@ Partial Friend Class MainForm
         End If
 
         If Errors Then
-            ' This shows the text of the last check that failed; Me. reaches past the local errMsg.
-            lbDStatus.Text = Me.ErrMsg
+            ' This shows the text of the last check that failed.
+            lbDStatus.Text = ErrMsg
         Else
             ' Disabling the button marks these loads as synchronized, the same way cmdSyncG marks
             ' geometry.
@@ -191,9 +191,9 @@ cmdSyncD_Error:
                 MsgBox(msg, MsgBoxStyle.Exclamation, "BRIDGwall")
             ' End stops the whole process at once, without running FormClosing.
             Case Else
-                errMsg = "Error Number (cmdSyncD) " & Err.Number & " " & Err.Description
-                errMsg = errMsg & vbCr & "BRIDGwall will now End"
-                MsgBox(errMsg, MsgBoxStyle.Exclamation, "BRIDGwall")
+                ErrorMessage = "Error Number (cmdSyncD) " & Err.Number & " " & Err.Description
+                ErrorMessage = ErrorMessage & vbCr & "BRIDGwall will now End"
+                MsgBox(ErrorMessage, MsgBoxStyle.Exclamation, "BRIDGwall")
                 End
         End Select
         ' Protect the input sheet
