@@ -34,8 +34,8 @@ Partial Friend Class MainForm
         ws = xlBook.Worksheets("Labels")
         Dim VBlabel As String
         Dim VBtext As String
-        Dim ctlText As Decimal
-        Dim ctlRow As System.Windows.Forms.Label
+        Dim Factor As Decimal
+        Dim ctlLabel As System.Windows.Forms.Label
         ' Vi is the column offset from the control-name column on Labels: 1 holds metric text, 2
         ' holds imperial text.
         If obMetric.Checked Then
@@ -86,8 +86,8 @@ Partial Friend Class MainForm
             If ws("VBlabel").Offset(ct, 0).Value = "" Then Exit Do
             VBlabel = ws("VBlabel").Offset(ct, 0).Value
             VBtext = ws("VBlabel").Offset(ct, Vi).Value
-            ctlRow = Me.Controls.Find(VBlabel, True)(0)
-            ctlRow.Text = VBtext
+            ctlLabel = Me.Controls.Find(VBlabel, True)(0)
+            ctlLabel.Text = VBtext
         Loop
         ' ct is reset so the second table is read from its first row.
         ct = 0
@@ -99,8 +99,8 @@ Partial Friend Class MainForm
                 If ws("VBlabelA").Offset(ct, 0).Value = "" Then Exit Do
                 VBlabel = ws("VBlabelA").Offset(ct, 0).Value
                 VBtext = ws("VBlabelA").Offset(ct, Vi).Value
-                ctlRow = Me.Controls.Find(VBlabel, True)(0)
-                ctlRow.Text = VBtext
+                ctlLabel = Me.Controls.Find(VBlabel, True)(0)
+                ctlLabel.Text = VBtext
             Loop
             Me.Label130.Text = "Fv is applied to create a uniform soil bearing pressure over footing plan. Righting Moment is about point X of footing toe."
         Else
@@ -109,8 +109,8 @@ Partial Friend Class MainForm
                 If ws("VBlabelR").Offset(ct, 0).Value = "" Then Exit Do
                 VBlabel = ws("VBlabelR").Offset(ct, 0).Value
                 VBtext = ws("VBlabelR").Offset(ct, Vi).Value
-                ctlRow = Me.Controls.Find(VBlabel, True)(0)
-                ctlRow.Text = VBtext
+                ctlLabel = Me.Controls.Find(VBlabel, True)(0)
+                ctlLabel.Text = VBtext
             Loop
             Me.Label130.Text = ""
         End If
@@ -123,40 +123,40 @@ Partial Friend Class MainForm
         ' text, so such fields become "0.000". Each switch rounds to three decimals, so switching
         ' back and forth may not restore the exact entries.
         If FileStatus = "Loaded" And Rescale Then
-            ' ctlText is Decimal, so every factor cell read into it must hold a number.
-            ctlText = wk2("Units").Offset(3, 4).Value
+            ' Factor is Decimal, so every factor cell read into it must hold a number.
+            Factor = wk2("Units").Offset(3, 4).Value
             If obImperial.Checked Then
                 UseFormat = "####0.000"
             Else
                 UseFormat = "####0.000"
             End If
             'Bearing Pressures
-            If DesignType = "Abutment" Then tbB51.Text = Format(Val(tbB51.Text) * ctlText, UseFormat)
-            tbB61.Text = Format(Val(tbB61.Text) * ctlText, UseFormat)
-            tbB22.Text = Format(Val(tbB22.Text) * ctlText, UseFormat)
+            If DesignType = "Abutment" Then tbB51.Text = Format(Val(tbB51.Text) * Factor, UseFormat)
+            tbB61.Text = Format(Val(tbB61.Text) * Factor, UseFormat)
+            tbB22.Text = Format(Val(tbB22.Text) * Factor, UseFormat)
 
             'Geometry
-            tbY1.Text = Format(Val(tbY1.Text) * ctlText, UseFormat)
-            tbY2.Text = Format(Val(tbY2.Text) * ctlText, UseFormat)
-            tbY3.Text = Format(Val(tbY3.Text) * ctlText, UseFormat)
+            tbY1.Text = Format(Val(tbY1.Text) * Factor, UseFormat)
+            tbY2.Text = Format(Val(tbY2.Text) * Factor, UseFormat)
+            tbY3.Text = Format(Val(tbY3.Text) * Factor, UseFormat)
 
-            tbW1.Text = Format(Val(tbW1.Text) * ctlText, UseFormat)
-            tbW2.Text = Format(Val(tbW2.Text) * ctlText, UseFormat)
-            tbW3.Text = Format(Val(tbW3.Text) * ctlText, UseFormat)
-            tbW4.Text = Format(Val(tbW4.Text) * ctlText, UseFormat)
-            tbW5.Text = Format(Val(tbW5.Text) * ctlText, UseFormat)
-            tbW6.Text = Format(Val(tbW6.Text) * ctlText, UseFormat)
+            tbW1.Text = Format(Val(tbW1.Text) * Factor, UseFormat)
+            tbW2.Text = Format(Val(tbW2.Text) * Factor, UseFormat)
+            tbW3.Text = Format(Val(tbW3.Text) * Factor, UseFormat)
+            tbW4.Text = Format(Val(tbW4.Text) * Factor, UseFormat)
+            tbW5.Text = Format(Val(tbW5.Text) * Factor, UseFormat)
+            tbW6.Text = Format(Val(tbW6.Text) * Factor, UseFormat)
 
-            tbG1.Text = Format(Val(tbG1.Text) * ctlText, UseFormat)
-            tbG2.Text = Format(Val(tbG2.Text) * ctlText, UseFormat)
+            tbG1.Text = Format(Val(tbG1.Text) * Factor, UseFormat)
+            tbG2.Text = Format(Val(tbG2.Text) * Factor, UseFormat)
 
             'Strutural
-            tbVD1.Text = Format(Val(tbVD1.Text) * ctlText, UseFormat)
-            tbp.Text = Format(Val(tbp.Text) * ctlText, UseFormat)
+            tbVD1.Text = Format(Val(tbVD1.Text) * Factor, UseFormat)
+            tbp.Text = Format(Val(tbp.Text) * Factor, UseFormat)
 
             'Analysis
             ' Group using the factor at offset 9: unfactored Fs/Fh results and the GL depths.
-            ctlText = wk2("Units").Offset(9, 4).Value
+            Factor = wk2("Units").Offset(9, 4).Value
 
             If obImperial.Checked Then
                 UseFormat = "####0.000"
@@ -164,18 +164,18 @@ Partial Friend Class MainForm
                 UseFormat = "####0.000"
             End If
 
-            tbB101.Text = Format(Val(tbB101.Text) * ctlText, UseFormat) 'Unfactored Fs Aa
-            tbB62.Text = Format(Val(tbB62.Text) * ctlText, UseFormat) 'Unfactored Fh Ad
-            tbB102.Text = Format(Val(tbB102.Text) * ctlText, UseFormat) 'Unfactored Fs Aa
-            tbB132.Text = Format(Val(tbB132.Text) * ctlText, UseFormat) 'Unfactored Fh Ad
-            tbB112.Text = Format(Val(tbB112.Text) * ctlText, UseFormat) 'Unfactored Fs Ai
-            tbB122.Text = Format(Val(tbB122.Text) * ctlText, UseFormat) 'Unfactored Fh Ad
-            tbG11.Text = Format(Val(tbG11.Text) * ctlText, UseFormat) 'GL1 from bottom of process layer down to wall bottom or shear key
-            tbGL2.Text = Format(Val(tbGL2.Text) * ctlText, UseFormat) 'GL2 depth of active passive wedge
-            tbG12.Text = Format(Val(tbG12.Text) * ctlText, UseFormat) 'GL3 vertical depth down to shear key or bottom of wall under consideration
+            tbB101.Text = Format(Val(tbB101.Text) * Factor, UseFormat) 'Unfactored Fs Aa
+            tbB62.Text = Format(Val(tbB62.Text) * Factor, UseFormat) 'Unfactored Fh Ad
+            tbB102.Text = Format(Val(tbB102.Text) * Factor, UseFormat) 'Unfactored Fs Aa
+            tbB132.Text = Format(Val(tbB132.Text) * Factor, UseFormat) 'Unfactored Fh Ad
+            tbB112.Text = Format(Val(tbB112.Text) * Factor, UseFormat) 'Unfactored Fs Ai
+            tbB122.Text = Format(Val(tbB122.Text) * Factor, UseFormat) 'Unfactored Fh Ad
+            tbG11.Text = Format(Val(tbG11.Text) * Factor, UseFormat) 'GL1 from bottom of process layer down to wall bottom or shear key
+            tbGL2.Text = Format(Val(tbGL2.Text) * Factor, UseFormat) 'GL2 depth of active passive wedge
+            tbG12.Text = Format(Val(tbG12.Text) * Factor, UseFormat) 'GL3 vertical depth down to shear key or bottom of wall under consideration
 
             ' Group using the factor at offset 5: the L loads and PD shear values.
-            ctlText = wk2("Units").Offset(5, 4).Value
+            Factor = wk2("Units").Offset(5, 4).Value
 
             If obImperial.Checked Then
                 UseFormat = "####0.000"
@@ -183,27 +183,27 @@ Partial Friend Class MainForm
                 UseFormat = "####0.000"
             End If
 
-            tbL11.Text = Format(Val(tbL11.Text) * ctlText, UseFormat) 'Unfactored Fs
-            tbL21.Text = Format(Val(tbL21.Text) * ctlText, UseFormat) 'Unfactored Fh
-            tbL31.Text = Format(Val(tbL31.Text) * ctlText, UseFormat) 'Unfactored Fs
-            tbL41.Text = Format(Val(tbL41.Text) * ctlText, UseFormat) 'Unfactored Fh
-            tbL51.Text = Format(Val(tbL51.Text) * ctlText, UseFormat) 'Unfactored Fs
-            tbL61.Text = Format(Val(tbL61.Text) * ctlText, UseFormat) 'Unfactored Fh
-            tbL12.Text = Format(Val(tbL12.Text) * ctlText, UseFormat) 'Factored Fs
-            tbL22.Text = Format(Val(tbL22.Text) * ctlText, UseFormat) 'Factored Fh
-            tbL32.Text = Format(Val(tbL32.Text) * ctlText, UseFormat) 'Factored Fs
-            tbL42.Text = Format(Val(tbL42.Text) * ctlText, UseFormat) 'Factored Fh
-            tbL52.Text = Format(Val(tbL52.Text) * ctlText, UseFormat) 'Factored Fs
-            tbL62.Text = Format(Val(tbL62.Text) * ctlText, UseFormat) 'Factored Fh
-            tbL71.Text = Format(Val(tbL71.Text) * ctlText, UseFormat) 'Unfactored Fs
-            tbL72.Text = Format(Val(tbL72.Text) * ctlText, UseFormat) 'Unfactored Fh
+            tbL11.Text = Format(Val(tbL11.Text) * Factor, UseFormat) 'Unfactored Fs
+            tbL21.Text = Format(Val(tbL21.Text) * Factor, UseFormat) 'Unfactored Fh
+            tbL31.Text = Format(Val(tbL31.Text) * Factor, UseFormat) 'Unfactored Fs
+            tbL41.Text = Format(Val(tbL41.Text) * Factor, UseFormat) 'Unfactored Fh
+            tbL51.Text = Format(Val(tbL51.Text) * Factor, UseFormat) 'Unfactored Fs
+            tbL61.Text = Format(Val(tbL61.Text) * Factor, UseFormat) 'Unfactored Fh
+            tbL12.Text = Format(Val(tbL12.Text) * Factor, UseFormat) 'Factored Fs
+            tbL22.Text = Format(Val(tbL22.Text) * Factor, UseFormat) 'Factored Fh
+            tbL32.Text = Format(Val(tbL32.Text) * Factor, UseFormat) 'Factored Fs
+            tbL42.Text = Format(Val(tbL42.Text) * Factor, UseFormat) 'Factored Fh
+            tbL52.Text = Format(Val(tbL52.Text) * Factor, UseFormat) 'Factored Fs
+            tbL62.Text = Format(Val(tbL62.Text) * Factor, UseFormat) 'Factored Fh
+            tbL71.Text = Format(Val(tbL71.Text) * Factor, UseFormat) 'Unfactored Fs
+            tbL72.Text = Format(Val(tbL72.Text) * Factor, UseFormat) 'Unfactored Fh
 
-            tbPD1.Text = Format(Val(tbPD1.Text) * ctlText, UseFormat) 'Shear Equal Kd*WW+Ep*Hss+Ea*Hgs
-            tbPD21.Text = Format(Val(tbPD21.Text) * ctlText, UseFormat) 'Shear Equal Qd*Hd+Ws*W
-            tbPD22.Text = Format(Val(tbPD22.Text) * ctlText, UseFormat) 'Shear Equal Qd*Hd+Ws*W +(apply active)
+            tbPD1.Text = Format(Val(tbPD1.Text) * Factor, UseFormat) 'Shear Equal Kd*WW+Ep*Hss+Ea*Hgs
+            tbPD21.Text = Format(Val(tbPD21.Text) * Factor, UseFormat) 'Shear Equal Qd*Hd+Ws*W
+            tbPD22.Text = Format(Val(tbPD22.Text) * Factor, UseFormat) 'Shear Equal Qd*Hd+Ws*W +(apply active)
 
             ' Group using the factor at offset 10, which includes density.
-            ctlText = wk2("Units").Offset(10, 4).Value
+            Factor = wk2("Units").Offset(10, 4).Value
 
             If obImperial.Checked Then
                 UseFormat = "####0.000"
@@ -211,52 +211,52 @@ Partial Friend Class MainForm
                 UseFormat = "####0.000"
             End If
 
-            tbB11.Text = Format(Val(tbB11.Text) * ctlText, UseFormat)
-            tbB21.Text = Format(Val(tbB21.Text) * ctlText, UseFormat)
-            tbB12.Text = Format(Val(tbB12.Text) * ctlText, UseFormat)
-            tbB152.Text = Format(Val(tbB152.Text) * ctlText, UseFormat)
-            tbDensity.Text = Format(Val(tbDensity.Text) * ctlText, UseFormat)
+            tbB11.Text = Format(Val(tbB11.Text) * Factor, UseFormat)
+            tbB21.Text = Format(Val(tbB21.Text) * Factor, UseFormat)
+            tbB12.Text = Format(Val(tbB12.Text) * Factor, UseFormat)
+            tbB152.Text = Format(Val(tbB152.Text) * Factor, UseFormat)
+            tbDensity.Text = Format(Val(tbDensity.Text) * Factor, UseFormat)
 
             ' Group using the factor at offset 6.
-            ctlText = wk2("Units").Offset(6, 4).Value
+            Factor = wk2("Units").Offset(6, 4).Value
 
             If obImperial.Checked Then
             Else
             End If
             UseFormat = "####0.000"
 
-            tbL91.Text = Format(Val(tbL91.Text) * ctlText, UseFormat)
-            tbL92.Text = Format(Val(tbL92.Text) * ctlText, UseFormat)
-            tbL101.Text = Format(Val(tbL101.Text) * ctlText, UseFormat)
-            tbL102.Text = Format(Val(tbL102.Text) * ctlText, UseFormat)
-            tbL111.Text = Format(Val(tbL111.Text) * ctlText, UseFormat)
-            tbL112.Text = Format(Val(tbL112.Text) * ctlText, UseFormat)
-            tbL121.Text = Format(Val(tbL121.Text) * ctlText, UseFormat)
-            tbL122.Text = Format(Val(tbL122.Text) * ctlText, UseFormat)
-            tbPD31.Text = Format(Val(tbPD31.Text) * ctlText, UseFormat)
-            tbPD41.Text = Format(Val(tbPD41.Text) * ctlText, UseFormat)
-            tbPD51.Text = Format(Val(tbPD51.Text) * ctlText, UseFormat)
-            tbPD61.Text = Format(Val(tbPD61.Text) * ctlText, UseFormat)
+            tbL91.Text = Format(Val(tbL91.Text) * Factor, UseFormat)
+            tbL92.Text = Format(Val(tbL92.Text) * Factor, UseFormat)
+            tbL101.Text = Format(Val(tbL101.Text) * Factor, UseFormat)
+            tbL102.Text = Format(Val(tbL102.Text) * Factor, UseFormat)
+            tbL111.Text = Format(Val(tbL111.Text) * Factor, UseFormat)
+            tbL112.Text = Format(Val(tbL112.Text) * Factor, UseFormat)
+            tbL121.Text = Format(Val(tbL121.Text) * Factor, UseFormat)
+            tbL122.Text = Format(Val(tbL122.Text) * Factor, UseFormat)
+            tbPD31.Text = Format(Val(tbPD31.Text) * Factor, UseFormat)
+            tbPD41.Text = Format(Val(tbPD41.Text) * Factor, UseFormat)
+            tbPD51.Text = Format(Val(tbPD51.Text) * Factor, UseFormat)
+            tbPD61.Text = Format(Val(tbPD61.Text) * Factor, UseFormat)
 
-            tbPD32.Text = Format(Val(tbPD32.Text) * ctlText, UseFormat)
-            tbPD42.Text = Format(Val(tbPD42.Text) * ctlText, UseFormat)
-            tbPD52.Text = Format(Val(tbPD52.Text) * ctlText, UseFormat)
-            tbPD62.Text = Format(Val(tbPD62.Text) * ctlText, UseFormat)
-            tbPD72.Text = Format(Val(tbPD72.Text) * ctlText, UseFormat)
+            tbPD32.Text = Format(Val(tbPD32.Text) * Factor, UseFormat)
+            tbPD42.Text = Format(Val(tbPD42.Text) * Factor, UseFormat)
+            tbPD52.Text = Format(Val(tbPD52.Text) * Factor, UseFormat)
+            tbPD62.Text = Format(Val(tbPD62.Text) * Factor, UseFormat)
+            tbPD72.Text = Format(Val(tbPD72.Text) * Factor, UseFormat)
 
             ' Group using the factor at offset 8. UseFormat is still the three-decimal format set
             ' above.
-            ctlText = wk2("Units").Offset(8, 4).Value
+            Factor = wk2("Units").Offset(8, 4).Value
 
             If obImperial.Checked Then
             Else
             End If
 
-            tbD11.Text = Format(Val(tbD11.Text) * ctlText, UseFormat)
-            tbD21.Text = Format(Val(tbD21.Text) * ctlText, UseFormat)
+            tbD11.Text = Format(Val(tbD11.Text) * Factor, UseFormat)
+            tbD21.Text = Format(Val(tbD21.Text) * Factor, UseFormat)
 
             ' Group using the factor at offset 7, which includes the max/min Fh results.
-            ctlText = wk2("Units").Offset(7, 4).Value
+            Factor = wk2("Units").Offset(7, 4).Value
 
             If obImperial.Checked Then
                 UseFormat = "####0.000"
@@ -264,14 +264,14 @@ Partial Friend Class MainForm
                 UseFormat = "####0.000"
             End If
 
-            tbD12.Text = Format(Val(tbD12.Text) * ctlText, UseFormat)
-            tbD22.Text = Format(Val(tbD22.Text) * ctlText, UseFormat)
-            tbD23.Text = Format(Val(tbD23.Text) * ctlText, UseFormat)
+            tbD12.Text = Format(Val(tbD12.Text) * Factor, UseFormat)
+            tbD22.Text = Format(Val(tbD22.Text) * Factor, UseFormat)
+            tbD23.Text = Format(Val(tbD23.Text) * Factor, UseFormat)
 
-            tbMaxFh1.Text = Format(Val(tbMaxFh1.Text) * ctlText, UseFormat)
-            tbMaxFh2.Text = Format(Val(tbMaxFh2.Text) * ctlText, UseFormat)
-            tbMinFh1.Text = Format(Val(tbMinFh1.Text) * ctlText, UseFormat)
-            tbMinFh2.Text = Format(Val(tbMinFh2.Text) * ctlText, UseFormat)
+            tbMaxFh1.Text = Format(Val(tbMaxFh1.Text) * Factor, UseFormat)
+            tbMaxFh2.Text = Format(Val(tbMaxFh2.Text) * Factor, UseFormat)
+            tbMinFh1.Text = Format(Val(tbMinFh1.Text) * Factor, UseFormat)
+            tbMinFh2.Text = Format(Val(tbMinFh2.Text) * Factor, UseFormat)
 
         End If
 
