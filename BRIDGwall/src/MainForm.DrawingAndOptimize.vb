@@ -303,12 +303,12 @@ Partial Friend Class MainForm
     'SEE XLOptimize for how this program is optimized
     Private Sub Optimize()
 
-        Dim Ballast_Width As Single,
+        Dim Best_Toe_Width As Single,
         Toe_Width As Single,
         Heel_Width As Single,
-        Thickness As Single,
-        Keyed_Footing_Width As Single,
-        Ballast_Footing_Width As Single 'Added 12/30/16
+        Total_Height As Single,
+        Wall_Offset As Single,
+        Best_Heel_Width As Single 'Added 12/30/16
 
         ' Stays -1 until a trial passes.
         Dim TrialB As Single = -1
@@ -333,12 +333,12 @@ Partial Friend Class MainForm
 
         Toe_Width = Val(tbW1.Text)
         Heel_Width = Val(tbW3.Text)
-        Thickness = Val(tbY1.Text) + Val(tbY2.Text) + Val(tbY3.Text)
+        Total_Height = Val(tbY1.Text) + Val(tbY2.Text) + Val(tbY3.Text)
         '-------------------------
-        Ballast_Width = Thickness * 2 'least width
-        Ballast_Footing_Width = Thickness * 2
+        Best_Toe_Width = Total_Height * 2 'least width
+        Best_Heel_Width = Total_Height * 2
         ' Rounded to the display format so the sheet sees the same width the user sees.
-        Keyed_Footing_Width = CSng(Format(Val(tbW5.Text), UseFormat))
+        Wall_Offset = CSng(Format(Val(tbW5.Text), UseFormat))
 
         wi = xlBook.Worksheets("Input") ' Select sheet 
         ' Cells on the protected Input sheet can only be written after this.
@@ -361,7 +361,7 @@ Partial Friend Class MainForm
 
             If rbFixNone.Checked Then
 
-                For TrialT = 0 To (Thickness * 2) Step dincrement
+                For TrialT = 0 To (Total_Height * 2) Step dincrement
 
                     ' Offset 3 holds the toe, 5 the heel and 7 the toe plus keyed footing width.
                     ' Each trial is rounded to two decimals so stepping drift in Single, such as
@@ -369,9 +369,9 @@ Partial Friend Class MainForm
                     wi.Range("Dimensions").Offset(3, 0).Value = Format(TrialT, "##0.00")
 
                     ' For example, a toe of 1.20 with W5 = 0.50 writes 1.70.
-                    wi.Range("Dimensions").Offset(7, 0).Value = CDbl(Format(TrialT, "##0.00")) + Keyed_Footing_Width
+                    wi.Range("Dimensions").Offset(7, 0).Value = CDbl(Format(TrialT, "##0.00")) + Wall_Offset
 
-                    For trial = 0.05 To (Thickness * 2) Step 0.05
+                    For trial = 0.05 To (Total_Height * 2) Step 0.05
 
                         wi.Range("Dimensions").Offset(5, 0).Value = Format(trial, "##0.00")
 
@@ -388,18 +388,18 @@ Partial Friend Class MainForm
                             If wk2.Range("Optimize").Value = 7 Then
 
                                 ' Best so far is the smallest toe plus heel. Both start at
-                                ' Thickness * 2, so the first passing pair always beats that bound
-                                ' of 4 * Thickness.
-                                If TrialT + trial < Ballast_Width + Ballast_Footing_Width Then
-                                    Ballast_Width = CSng(Format(TrialT, "##0.00")) 'record best trial so far
-                                    Ballast_Footing_Width = CSng(Format(trial, "##0.00")) 'added 12/30/16
-                                    TrialB = Ballast_Width + Ballast_Footing_Width
+                                ' Total_Height * 2, so the first passing pair always beats that bound
+                                ' of 4 * Total_Height.
+                                If TrialT + trial < Best_Toe_Width + Best_Heel_Width Then
+                                    Best_Toe_Width = CSng(Format(TrialT, "##0.00")) 'record best trial so far
+                                    Best_Heel_Width = CSng(Format(trial, "##0.00")) 'added 12/30/16
+                                    TrialB = Best_Toe_Width + Best_Heel_Width
                                 End If
                                 ' For this toe the first passing heel is the smallest one, and a
                                 ' wider heel only adds width, so the heel loop stops here.
                                 Exit For
   
-                            ElseIf CDbl(Format(TrialT + trial, "##0.00")) > Ballast_Width + Ballast_Footing_Width Then
+                            ElseIf CDbl(Format(TrialT + trial, "##0.00")) > Best_Toe_Width + Best_Heel_Width Then
                                 Exit For
                             End If
 
@@ -414,10 +414,10 @@ Partial Friend Class MainForm
                 Show() 'Redraw the screen
 
                 If TrialB >= 0 Then 'record width in Excel Worksheet 2
-                    Message = "Optimum Width: Toe=" & Ballast_Width & "   Heel=" & Ballast_Footing_Width 'Present trial results in English
+                    Message = "Optimum Width: Toe=" & Best_Toe_Width & "   Heel=" & Best_Heel_Width 'Present trial results in English
                     Message = Message & vbCr & "Click Synchronize to Accept Values"
                     MsgBox(Message, vbInformation)
-                    tbW1.Text = Ballast_Width : tbW3.Text = Ballast_Footing_Width
+                    tbW1.Text = Best_Toe_Width : tbW3.Text = Best_Heel_Width
                 Else
                     MsgBox("Unable to Optimize", vbInformation, "BRIDGwall")
                     tbW1.Text = Toe_Width : tbW3.Text = Heel_Width
@@ -429,25 +429,25 @@ Partial Friend Class MainForm
                 ' With the heel fixed, only the toe varies and the heel stays at the entered
                 ' width.
                 trial = Heel_Width
-                Ballast_Footing_Width = Heel_Width
+                Best_Heel_Width = Heel_Width
 
-                For TrialT = 0 To Thickness * 2 Step dincrement
+                For TrialT = 0 To Total_Height * 2 Step dincrement
 
                     wi.Range("Dimensions").Offset(3, 0).Value = Format(TrialT, "##0.00")
-                    wi.Range("Dimensions").Offset(7, 0).Value = CDbl(Format(TrialT, "##0.00")) + Keyed_Footing_Width
+                    wi.Range("Dimensions").Offset(7, 0).Value = CDbl(Format(TrialT, "##0.00")) + Wall_Offset
 
                     Try
                         Validity = CShort(wk2.Range("Optimize").Value)
 
                         If wk2.Range("Optimize").Value = 7 Then
 
-                            If TrialT + trial < Ballast_Width + Ballast_Footing_Width Then
-                                Ballast_Width = CSng(Format(TrialT, "##0.00")) 'record best trial so far
-                                TrialB = Ballast_Width + Ballast_Footing_Width
+                            If TrialT + trial < Best_Toe_Width + Best_Heel_Width Then
+                                Best_Toe_Width = CSng(Format(TrialT, "##0.00")) 'record best trial so far
+                                TrialB = Best_Toe_Width + Best_Heel_Width
                             End If
                             Exit For
 
-                        ElseIf CDbl(Format(TrialT + trial, "##0.00")) > Ballast_Width + Ballast_Footing_Width Then
+                        ElseIf CDbl(Format(TrialT + trial, "##0.00")) > Best_Toe_Width + Best_Heel_Width Then
                             Exit For
                         End If
 
@@ -464,10 +464,10 @@ Partial Friend Class MainForm
                 Show()
 
                 If TrialB >= 0 Then 'record width in Excel Worksheet 2
-                    Message = "Optimum Width: Toe=" & Ballast_Width & "" 'Present trial results in English
+                    Message = "Optimum Width: Toe=" & Best_Toe_Width & "" 'Present trial results in English
                     Message = Message & vbCr & "Click Synchronize to Accept Values"
                     MsgBox(Message, vbInformation)
-                    tbW1.Text = Ballast_Width
+                    tbW1.Text = Best_Toe_Width
 
                 Else
                     MsgBox("Unable to Optimize", vbInformation, "BRIDGwall")
@@ -477,9 +477,9 @@ Partial Friend Class MainForm
             ElseIf rbFixToe.Checked Then
                 'Start with toe increasing until W1 gets big enough to make Heel get smaller
                 TrialT = Toe_Width
-                Ballast_Width = Toe_Width
+                Best_Toe_Width = Toe_Width
 
-                For trial = 0.05 To (Thickness * 2) Step dincrement
+                For trial = 0.05 To (Total_Height * 2) Step dincrement
 
 
                     wi.Range("Dimensions").Offset(5, 0).Value = Format(trial, "##0.00")
@@ -489,13 +489,13 @@ Partial Friend Class MainForm
                         Validity = CShort(wk2.Range("Optimize").Value)
                         If wk2.Range("Optimize").Value = 7 Then
 
-                            If Toe_Width + trial < Ballast_Width + Ballast_Footing_Width Then
-                                Ballast_Footing_Width = CSng(Format(trial, "##0.00")) 'record best trial so far
-                                TrialB = Ballast_Width + Ballast_Footing_Width
+                            If Toe_Width + trial < Best_Toe_Width + Best_Heel_Width Then
+                                Best_Heel_Width = CSng(Format(trial, "##0.00")) 'record best trial so far
+                                TrialB = Best_Toe_Width + Best_Heel_Width
                             End If
                             Exit For
 
-                        ElseIf CDbl(Format(TrialT + trial, "##0.00")) > Ballast_Width + Ballast_Footing_Width Then
+                        ElseIf CDbl(Format(TrialT + trial, "##0.00")) > Best_Toe_Width + Best_Heel_Width Then
                             Exit For
                         End If
 
@@ -506,10 +506,10 @@ Partial Friend Class MainForm
                 Show()
 
                 If TrialB >= 0 Then 'record width in Excel Worksheet 2
-                    Message = "Optimum Width: Heel=" & Ballast_Footing_Width 'Present trial results in English
+                    Message = "Optimum Width: Heel=" & Best_Heel_Width 'Present trial results in English
                     Message = Message & vbCr & "Click Synchronize to Accept Values"
                     MsgBox(Message, vbInformation)
-                    tbW3.Text = Ballast_Footing_Width
+                    tbW3.Text = Best_Heel_Width
                 Else
                     MsgBox("Unable to Optimize", vbInformation, "BRIDGwall")
                     tbW3.Text = Heel_Width
@@ -523,12 +523,12 @@ Partial Friend Class MainForm
             ' the answer.
             wi.Range("Dimensions").Offset(5, 0).Value = "0.0"
 
-            For TrialT = 0 To Thickness * 2 Step dincrement
+            For TrialT = 0 To Total_Height * 2 Step dincrement
 
                 wi.Range("Dimensions").Offset(3, 0).Value = Format(TrialT, "##0.00")
 
 
-                wi.Range("Dimensions").Offset(7, 0).Value = CDbl(Format(TrialT, "##0.00")) + Keyed_Footing_Width
+                wi.Range("Dimensions").Offset(7, 0).Value = CDbl(Format(TrialT, "##0.00")) + Wall_Offset
 
                 lbError.Text = "Toe=" & Format(TrialT, "##0.00")
 
@@ -537,8 +537,8 @@ Partial Friend Class MainForm
 
                     Validity = CShort(wk2.Range("Optimize").Value)
                     If wk2.Range("Optimize").Value = 7 Then
-                        Ballast_Width = CSng(Format(TrialT, "##0.00"))
-                        TrialB = Ballast_Width
+                        Best_Toe_Width = CSng(Format(TrialT, "##0.00"))
+                        TrialB = Best_Toe_Width
                         Exit For
                     End If
 
@@ -550,10 +550,10 @@ Partial Friend Class MainForm
             Optimizing = False
             Show()
             If TrialB >= 0 Then 'record width in Excel Worksheet 2
-                Message = "Optimum Width: Toe=" & Ballast_Width 'Present trial results in English
+                Message = "Optimum Width: Toe=" & Best_Toe_Width 'Present trial results in English
                 Message = Message & vbCr & "Click Synchronize to Accept Values"
                 MsgBox(Message, vbInformation)
-                tbW1.Text = Ballast_Width
+                tbW1.Text = Best_Toe_Width
             Else
                 MsgBox("Unable to Optimize", vbInformation, "BRIDGwall")
                 tbW1.Text = Toe_Width
