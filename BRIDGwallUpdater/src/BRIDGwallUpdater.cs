@@ -137,19 +137,15 @@ namespace BRIDGwallUpdater
 
         private void BRIDGwallUpdate_Load(object sender, EventArgs e)
         {
-            string sCurrent = "";
-            sCurrent = "Click Update to Download New Version of BRIDGwall.exe";
             Show();
             BringToFront();
-            this.lbStatus.Text = sCurrent;
+            lbStatus.Text = "Click Update to Download New Version of BRIDGwall.exe";
         }
 
         // download new BRIDGwall executable from server
         private void cmdUpdate_Click(object sender, EventArgs e)
         {
             WebClient Client = new WebClient();
-            float vMyPercent = 0F;
-            string vMsg = "";
             Client.DownloadProgressChanged += new DownloadProgressChangedEventHandler(Client_ProgressChanged);
             Client.DownloadFileCompleted += new AsyncCompletedEventHandler(Client_DownloadCompleted);
             ProgressBar1.Visible = true;
@@ -163,14 +159,14 @@ namespace BRIDGwallUpdater
         // get file transfer in progress
         private void Client_ProgressChanged(object sender, DownloadProgressChangedEventArgs e)
         {
-            double dReceived = double.Parse(e.BytesReceived.ToString());
-            double dTotal = double.Parse(e.TotalBytesToReceive.ToString());
+            double dReceived = e.BytesReceived;
+            double dTotal = e.TotalBytesToReceive;
             double dPercentage = (dReceived / dTotal) * 100;
             MyBytes = e.BytesReceived; // track that we are receiving a file
             Cursor.Current = Cursors.WaitCursor;
             if (dTotal > 0)
             {
-                ProgressBar1.Value = int.Parse(Math.Truncate(dPercentage).ToString());
+                ProgressBar1.Value = (int)dPercentage;
             }
         }
 
