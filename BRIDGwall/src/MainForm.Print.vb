@@ -36,7 +36,7 @@ Partial Friend Class MainForm
 
 
   Private Sub PrintTitle(ByRef MyTitle1 As String, ByRef MyTitle2 As String, ByRef MyProject As String)
-    Dim MyBook As String
+    Dim MyHeader As String
     'This procedure prints the Titles sheet with its headers
 
     ws = xlBook.Worksheets("Titles")
@@ -47,20 +47,20 @@ Partial Friend Class MainForm
     ws.Range("A10").Value = MyTitle1
     ws.Range("A11").Value = MyTitle2
 
-    MyBook = "&12Northfield Engineering Inc.&10" & vbLf & MyProject & vbLf
+    MyHeader = "&12Northfield Engineering Inc.&10" & vbLf & MyProject & vbLf
 
     ' Both "Y" and "R" count as licensed and show ExpDate. Any other value marks the copy as
     ' unlicensed.
     If Valid = "Y" Or Valid = "R" Then
-      MyBook = MyBook & "Printed on &D     Licensed (" & ExpDate & ")"
+      MyHeader = MyHeader & "Printed on &D     Licensed (" & ExpDate & ")"
     Else
-      MyBook = MyBook & "Printed on &D     Unlicensed Copy"
+      MyHeader = MyHeader & "Printed on &D     Unlicensed Copy"
     End If
 
     'Set Page Setup for Titles Sheet
     With xlBook.ActiveSheet.PageSetup
       .PrintArea = "A1:J45"
-      .CenterHeader = MyBook
+      .CenterHeader = MyHeader
       .LeftFooter = "&F" & vbCr & FilePath
       .RightFooter = ""
       .RightMargin = ExcelGlobal_definst.Application.InchesToPoints(0.5)
@@ -114,7 +114,6 @@ Partial Friend Class MainForm
     Dim Pw As Double
     Dim Hi As Double
     Dim MyRange As String
-    Dim MyBook As String
     Dim RowEnd As String
     Dim PrintRows As String
     ' Width is in points, 72 per inch, so a 540 pt wide table gives WidthIn = 7.5.
@@ -151,7 +150,6 @@ Partial Friend Class MainForm
     LHead3 = tbProject3.Text
     Right = tbProject4.Text
 
-    MyBook = "&12Northfield Engineering Inc.&10" & vbLf & MyProject & vbLf
     If Valid = "Y" Or Valid = "R" Then
       LicText = "Licensed" & " (" & ExpDate & ")"
     Else
@@ -269,15 +267,15 @@ Errorhandler:
   End Sub
 
   Private Sub cmdPrint_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdPrint.Click
-    Dim C As String = ""
+    Dim MyProject As String = ""
 
     On Error GoTo Errorhandler
     Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
     wi = xlBook.Worksheets("Input")
 
     ' The project text is the Project cell, eight spaces, then the cell directly below it.
-    C = wi.Range("Project").Value & "        "
-    C = C & wi.Range("Project").Offset(1, 0).Value
+    MyProject = wi.Range("Project").Value & "        "
+    MyProject = MyProject & wi.Range("Project").Offset(1, 0).Value
 
     ' The form is hidden while Excel prints or previews. Both exit paths show it again.
     Me.Hide()
@@ -287,113 +285,113 @@ Errorhandler:
     ' "Input_"). The names must match the workbook tabs exactly.
     If obMetric.Checked = True Then
       If cbInput.Checked = True Then
-        PrintSheet(C, "Input")
+        PrintSheet(MyProject, "Input")
       End If
 
       If cbG1.Checked = True Then
-        PrintSheet(C, "Geo 1")
+        PrintSheet(MyProject, "Geo 1")
       End If
 
       If cbG2.Checked = True Then
-        PrintSheet(C, "Geo 2")
+        PrintSheet(MyProject, "Geo 2")
       End If
 
       If cbG3.Checked = True Then
-        PrintSheet(C, "Geo 3")
+        PrintSheet(MyProject, "Geo 3")
       End If
 
       If cbG4.Checked = True Then
-        PrintSheet(C, "Geo 4")
+        PrintSheet(MyProject, "Geo 4")
       End If
 
       If cbG5.Checked = True Then
-        PrintSheet(C, "Geo 5")
+        PrintSheet(MyProject, "Geo 5")
       End If
 
       If cbS1.Checked = True Then
-        PrintSheet(C, "Str 1")
+        PrintSheet(MyProject, "Str 1")
       End If
 
       If cbS2.Checked = True Then
-        PrintSheet(C, "Str 2")
+        PrintSheet(MyProject, "Str 2")
       End If
 
       If cbS3.Checked = True Then
-        PrintSheet(C, "Str 3")
+        PrintSheet(MyProject, "Str 3")
       End If
 
       If cbS4.Checked = True Then
-        PrintSheet(C, "Str 4")
+        PrintSheet(MyProject, "Str 4")
       End If
 
       ' Design sheets print only when the code text is exactly "CHBDC" or "AASHTO". Any other code
       ' prints no design sheet even when ticked.
       If cbDesign1.Checked = True And DesignCode = "CHBDC" Then
-        PrintSheet(C, "Design 1")
+        PrintSheet(MyProject, "Design 1")
       End If
       If cbDesign1.Checked = True And DesignCode = "AASHTO" Then
-        PrintSheet(C, "Design1")
+        PrintSheet(MyProject, "Design1")
       End If
 
       If cbDesign2.Checked = True And DesignCode = "CHBDC" Then
-        PrintSheet(C, "Design 2")
+        PrintSheet(MyProject, "Design 2")
       End If
       If cbDesign2.Checked = True And DesignCode = "AASHTO" Then
-        PrintSheet(C, "Design2")
+        PrintSheet(MyProject, "Design2")
       End If
     Else
       If cbInput.Checked = True Then
-        PrintSheet(C, "Input_")
+        PrintSheet(MyProject, "Input_")
       End If
 
       If cbG1.Checked = True Then
-        PrintSheet(C, "Geo_1")
+        PrintSheet(MyProject, "Geo_1")
       End If
 
       If cbG2.Checked = True Then
-        PrintSheet(C, "Geo_2")
+        PrintSheet(MyProject, "Geo_2")
       End If
 
       If cbG3.Checked = True Then
-        PrintSheet(C, "Geo_3")
+        PrintSheet(MyProject, "Geo_3")
       End If
 
       If cbG4.Checked = True Then
-        PrintSheet(C, "Geo_4")
+        PrintSheet(MyProject, "Geo_4")
       End If
 
       If cbG5.Checked = True Then
-        PrintSheet(C, "Geo_5")
+        PrintSheet(MyProject, "Geo_5")
       End If
 
       If cbS1.Checked = True Then
-        PrintSheet(C, "Str_1")
+        PrintSheet(MyProject, "Str_1")
       End If
 
       If cbS2.Checked = True Then
-        PrintSheet(C, "Str_2")
+        PrintSheet(MyProject, "Str_2")
       End If
 
       If cbS3.Checked = True Then
-        PrintSheet(C, "Str_3")
+        PrintSheet(MyProject, "Str_3")
       End If
 
       If cbS4.Checked = True Then
-        PrintSheet(C, "Str_4")
+        PrintSheet(MyProject, "Str_4")
       End If
 
       If cbDesign1.Checked = True And DesignCode = "CHBDC" Then
-        PrintSheet(C, "Design_1")
+        PrintSheet(MyProject, "Design_1")
       End If
       If cbDesign1.Checked = True And DesignCode = "AASHTO" Then
-        PrintSheet(C, "Design1_")
+        PrintSheet(MyProject, "Design1_")
       End If
 
       If cbDesign2.Checked = True And DesignCode = "CHBDC" Then
-        PrintSheet(C, "Design_2")
+        PrintSheet(MyProject, "Design_2")
       End If
       If cbDesign2.Checked = True And DesignCode = "AASHTO" Then
-        PrintSheet(C, "Design2_")
+        PrintSheet(MyProject, "Design2_")
       End If
     End If
 
