@@ -10,13 +10,12 @@ Partial Friend Class MainForm
     ''' metric and "Design1_" for AASHTO imperial.
     ''' </summary>
     Private Sub ShowHideSheets()
-        Dim pm_style As String = DesignCode
-        Dim pm_setting As String
+        Dim UnitSystem As String
         ' Any state other than Metric checked counts as Imperial.
-        If obMetric.Checked Then pm_setting = "Metric" Else pm_setting = "Imperial"
+        If obMetric.Checked Then UnitSystem = "Metric" Else UnitSystem = "Imperial"
 
-        ' A style and setting pair not listed here leaves every sheet as it is.
-        If pm_style = "CHBDC" And pm_setting = "Metric" Then
+        ' A code and unit pair not listed here leaves every sheet as it is.
+        If DesignCode = "CHBDC" And UnitSystem = "Metric" Then
             ShowSheet("Input")
             ShowSheet("Geo 1")
             ShowSheet("Geo 2")
@@ -49,7 +48,7 @@ Partial Friend Class MainForm
             HideSheet("Design1_")
             HideSheet("Design2_")
 
-        ElseIf pm_style = "CHBDC" And pm_setting = "Imperial" Then
+        ElseIf DesignCode = "CHBDC" And UnitSystem = "Imperial" Then
             HideSheet("Input")
             HideSheet("Geo 1")
             HideSheet("Geo 2")
@@ -82,7 +81,7 @@ Partial Friend Class MainForm
             HideSheet("Design1_")
             HideSheet("Design2_")
 
-        ElseIf pm_style = "AASHTO" And pm_setting = "Metric" Then
+        ElseIf DesignCode = "AASHTO" And UnitSystem = "Metric" Then
             ShowSheet("Input")
             ShowSheet("Geo 1")
             ShowSheet("Geo 2")
@@ -116,7 +115,7 @@ Partial Friend Class MainForm
             HideSheet("Design1_")
             HideSheet("Design2_")
 
-        ElseIf pm_style = "AASHTO" And pm_setting = "Imperial" Then
+        ElseIf DesignCode = "AASHTO" And UnitSystem = "Imperial" Then
             HideSheet("Input")
             HideSheet("Geo 1")
             HideSheet("Geo 2")
