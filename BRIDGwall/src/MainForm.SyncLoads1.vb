@@ -30,7 +30,7 @@ Partial Class MainForm
             Exit Sub
         End If
         Dim EM As String, ErrorMessage As String, NumF As String
-        Dim error1 As Boolean
+        Dim L1Error As Boolean
 
         ' The sheet stays unprotected until it is reprotected after the checks or in the handler.
         wi = xlBook.Worksheets("Input")
@@ -45,27 +45,27 @@ Partial Class MainForm
         ' values, for example 10 and 5, is reported.
         If Val(tbG11.Text) <> 0.0 And Val(tbGL2.Text) <> 0.0 Then
             EM = "Enter either Live UDL Surcharge or Lateral Seismic Earth Pressure, Not Both"
-            error1 = SyncL1Error(EM)
+            L1Error = SyncL1Error(EM)
         End If
 
         EM = "Live UDL 2 Surcharge (SLS) is INVALID"
         ' Empty text passes and is written as 0, since Val returns 0 for it. Text such as "12abc"
         ' fails IsNumeric and is reported, but Val still writes 12. Negative numbers are rejected.
         If (Not IsNumeric(tbG11.Text) And tbG11.Text <> "") Or Val(tbG11.Text) * 1 < 0.0 Then
-            error1 = SyncL1Error(EM)
+            L1Error = SyncL1Error(EM)
         End If
         ' Format writes text with three decimals, so 2.5 becomes "2.500".
         wi.Range("UDL").Value = Format(Val(tbG11.Text), NumF)
 
         EM = "Lateral Seismic Earth Pressure (ULS) is INVALID"
         If (Not IsNumeric(tbGL2.Text) And tbGL2.Text <> "") Or Val(tbGL2.Text) * 1 < 0.0 Then
-            error1 = SyncL1Error(EM)
+            L1Error = SyncL1Error(EM)
         End If
         wi.Range("Seismic").Value = Format(Val(tbGL2.Text), NumF)
 
         EM = "Permanent UDL Surcharge (SLS) is INVALID"
         If (Not IsNumeric(tbG12.Text) And tbG12.Text <> "") Or Val(tbG12.Text) * 1 < 0.0 Then
-            error1 = SyncL1Error(EM)
+            L1Error = SyncL1Error(EM)
         End If
         ' Live UDL 1 goes in the row above, so the three surcharge cells sit in one column around
         ' UDL.
@@ -73,7 +73,7 @@ Partial Class MainForm
 
         EM = "Structure Density Must Be >= 0.0"
         If (Not IsNumeric(tbDensity.Text) And tbDensity.Text <> "") Or Val(tbDensity.Text) < 0.0 Then
-            error1 = SyncL1Error(EM)
+            L1Error = SyncL1Error(EM)
         End If
         wi.Range("Density").Value = Format(Val(tbDensity.Text), NumF)
 
@@ -82,13 +82,13 @@ Partial Class MainForm
         If DesignType = "Retaining Wall" Then
             EM = "Live UDL 1 Surcharge (SLS) is INVALID"
             If (Not IsNumeric(tbG01.Text) And tbG01.Text <> "") Or Val(tbG01.Text) * 1 < 0.0 Then
-                error1 = SyncL1Error(EM)
+                L1Error = SyncL1Error(EM)
             End If
             wi.Range("UDL").Offset(-1, 0).Value = Format(Val(tbG01.Text), NumF)
 
             EM = "Max. Fh for SLS is INVALID"
             If (Not IsNumeric(tbMaxFh1.Text) And tbMaxFh1.Text <> "") Or Val(tbMaxFh1.Text) < 0.0 Then
-                error1 = SyncL1Error(EM)
+                L1Error = SyncL1Error(EM)
             End If
             ' Cells are found by offset from the named range Density, so the sheet layout must
             ' keep these rows. Rows 5 to 8 hold Fh max and min for SLS and ULS, and row 5 two
@@ -97,64 +97,64 @@ Partial Class MainForm
             wi.Range("Density").Offset(5, 0).Value = Format(Val(tbMaxFh1.Text), NumF)
             EM = "Min. Fh for SLS is INVALID"
             If (Not IsNumeric(tbMinFh1.Text) And tbMinFh1.Text <> "") Or Val(tbMinFh1.Text) < 0.0 Then
-                error1 = SyncL1Error(EM)
+                L1Error = SyncL1Error(EM)
             End If
             wi.Range("Density").Offset(6, 0).Value = Format(Val(tbMinFh1.Text), NumF)
             EM = "Max. Fh for ULS is INVALID"
             If (Not IsNumeric(tbMaxFh2.Text) And tbMaxFh2.Text <> "") Or Val(tbMaxFh2.Text) < 0.0 Then
-                error1 = SyncL1Error(EM)
+                L1Error = SyncL1Error(EM)
             End If
             wi.Range("Density").Offset(7, 0).Value = Format(Val(tbMaxFh2.Text), NumF)
             EM = "Min. Fh for ULS is INVALID"
             If (Not IsNumeric(tbMinFh2.Text) And tbMinFh2.Text <> "") Or Val(tbMinFh2.Text) < 0.0 Then
-                error1 = SyncL1Error(EM)
+                L1Error = SyncL1Error(EM)
             End If
             wi.Range("Density").Offset(8, 0).Value = Format(Val(tbMinFh2.Text), NumF)
             EM = "Vertical distance from u/s of footing to Fh(m) is INVALID"
             If (Not IsNumeric(tbVD1.Text) And tbVD1.Text <> "") Or Val(tbVD1.Text) < 0.0 Then
-                error1 = SyncL1Error(EM)
+                L1Error = SyncL1Error(EM)
             End If
             wi.Range("Density").Offset(5, 2).Value = Format(Val(tbVD1.Text), NumF)
             EM = "Max. Fv for SLS is INVALID"
             If (Not IsNumeric(tbMaxFv1.Text) And tbMaxFv1.Text <> "") Or Val(tbMaxFv1.Text) < 0.0 Then
-                error1 = SyncL1Error(EM)
+                L1Error = SyncL1Error(EM)
             End If
             wi.Range("Density").Offset(10, 0).Value = Format(Val(tbMaxFv1.Text), NumF)
             EM = "Corresponding Mv (Max.) for SLS is INVALID"
             ' Mv may be negative here, and only non-numeric text is rejected. The righting moments
             ' in the other design type must be zero or more.
             If (Not IsNumeric(tbCMv1.Text) And tbCMv1.Text <> "") Then
-                error1 = SyncL1Error(EM)
+                L1Error = SyncL1Error(EM)
             End If
             wi.Range("Density").Offset(11, 0).Value = Format(Val(tbCMv1.Text), NumF)
             EM = "Max. Fv for ULS is INVALID"
             If (Not IsNumeric(tbMaxFv2.Text) And tbMaxFv2.Text <> "") Or Val(tbMaxFv2.Text) < 0.0 Then
-                error1 = SyncL1Error(EM)
+                L1Error = SyncL1Error(EM)
             End If
             wi.Range("Density").Offset(14, 0).Value = Format(Val(tbMaxFv2.Text), NumF)
             EM = "Corresponding Mv (Max.) for ULS is INVALID"
             If (Not IsNumeric(tbCMv2.Text) And tbCMv2.Text <> "") Then
-                error1 = SyncL1Error(EM)
+                L1Error = SyncL1Error(EM)
             End If
             wi.Range("Density").Offset(15, 0).Value = Format(Val(tbCMv2.Text), NumF)
             EM = "Min. Fv for SLS is INVALID"
             If (Not IsNumeric(tbMinFv1.Text) And tbMinFv1.Text <> "") Or Val(tbMinFv1.Text) < 0.0 Then
-                error1 = SyncL1Error(EM)
+                L1Error = SyncL1Error(EM)
             End If
             wi.Range("Density").Offset(12, 0).Value = Format(Val(tbMinFv1.Text), NumF)
             EM = "Corresponding Mv (Min.) for SLS is INVALID"
             If (Not IsNumeric(tbCMv3.Text) And tbCMv3.Text <> "") Then
-                error1 = SyncL1Error(EM)
+                L1Error = SyncL1Error(EM)
             End If
             wi.Range("Density").Offset(13, 0).Value = Format(Val(tbCMv3.Text), NumF)
             EM = "Min. Fv for ULS is INVALID"
             If (Not IsNumeric(tbMinFv2.Text) And tbMinFv2.Text <> "") Or Val(tbMinFv2.Text) < 0.0 Then
-                error1 = SyncL1Error(EM)
+                L1Error = SyncL1Error(EM)
             End If
             wi.Range("Density").Offset(16, 0).Value = Format(Val(tbMinFv2.Text), NumF)
             EM = "Corresponding Mv (Min.) for ULS is INVALID"
             If (Not IsNumeric(tbCMv4.Text) And tbCMv4.Text <> "") Then
-                error1 = SyncL1Error(EM)
+                L1Error = SyncL1Error(EM)
             End If
             wi.Range("Density").Offset(17, 0).Value = Format(Val(tbCMv4.Text), NumF)
             EM = "Min. Fh for SLS is INVALID"
@@ -163,53 +163,53 @@ Partial Class MainForm
             wi.Range("Approach").Value = comboL61.Text
             EM = "Max. Fv for SLS is INVALID"
             If (Not IsNumeric(tbMaxFv1.Text) And tbMaxFv1.Text <> "") Or Val(tbMaxFv1.Text) < 0.0 Then
-                error1 = SyncL1Error(EM)
+                L1Error = SyncL1Error(EM)
             End If
             ' Offsets from AddLoad pair each Fv with its righting moment in rows 0-1, 3-4, 6-7 and
             ' 9-10. Rows 2, 5 and 8 are not written here.
             wi.Range("AddLoad").Value = Format(Val(tbMaxFv1.Text), NumF)
             EM = "Corres. Righting Moment (Max.) for SLS is INVALID"
             If (Not IsNumeric(tbCMv1.Text) And tbCMv1.Text <> "") Or Val(tbCMv1.Text) < 0.0 Then
-                error1 = SyncL1Error(EM)
+                L1Error = SyncL1Error(EM)
             End If
             wi.Range("AddLoad").Offset(1, 0).Value = Format(Val(tbCMv1.Text), NumF)
             EM = "Max. Fv for ULS is INVALID"
             If (Not IsNumeric(tbMaxFv2.Text) And tbMaxFv2.Text <> "") Or Val(tbMaxFv2.Text) < 0.0 Then
-                error1 = SyncL1Error(EM)
+                L1Error = SyncL1Error(EM)
             End If
             wi.Range("AddLoad").Offset(6, 0).Value = Format(Val(tbMaxFv2.Text), NumF)
             EM = "Corres. Righting Moment (Max.) for ULS is INVALID"
             If (Not IsNumeric(tbCMv2.Text) And tbCMv2.Text <> "") Or Val(tbCMv2.Text) < 0.0 Then
-                error1 = SyncL1Error(EM)
+                L1Error = SyncL1Error(EM)
             End If
             wi.Range("AddLoad").Offset(7, 0).Value = Format(Val(tbCMv2.Text), NumF)
             EM = "Min. Fv for SLS is INVALID"
             If (Not IsNumeric(tbMinFv1.Text) And tbMinFv1.Text <> "") Or Val(tbMinFv1.Text) < 0.0 Then
-                error1 = SyncL1Error(EM)
+                L1Error = SyncL1Error(EM)
             End If
             wi.Range("AddLoad").Offset(3, 0).Value = Format(Val(tbMinFv1.Text), NumF)
             EM = "Corres. Righting Moment (Min.) for SLS is INVALID"
             If (Not IsNumeric(tbCMv3.Text) And tbCMv3.Text <> "") Or Val(tbCMv3.Text) < 0.0 Then
-                error1 = SyncL1Error(EM)
+                L1Error = SyncL1Error(EM)
             End If
             wi.Range("AddLoad").Offset(4, 0).Value = Format(Val(tbCMv3.Text), NumF)
             EM = "Min. Fv for ULS is INVALID"
             If (Not IsNumeric(tbMinFv2.Text) And tbMinFv2.Text <> "") Or Val(tbMinFv2.Text) < 0.0 Then
-                error1 = SyncL1Error(EM)
+                L1Error = SyncL1Error(EM)
             End If
             wi.Range("AddLoad").Offset(9, 0).Value = Format(Val(tbMinFv2.Text), NumF)
             EM = "Corres. Righting Moment (Min.) for ULS is INVALID"
             If (Not IsNumeric(tbCMv4.Text) And tbCMv4.Text <> "") Or Val(tbCMv4.Text) < 0.0 Then
-                error1 = SyncL1Error(EM)
+                L1Error = SyncL1Error(EM)
             End If
             wi.Range("AddLoad").Offset(10, 0).Value = Format(Val(tbCMv4.Text), NumF)
             EM = "Min. Fh for SLS is INVALID"
         End If
 
-        ' A failed check only sets error1, and every value has already been written by this point.
+        ' A failed check only sets L1Error, and every value has already been written by this point.
         ' On success, disabling the sync button marks this tab as synchronized. The Properties tab
         ' is tested for the same signal above.
-        If error1 = True Then
+        If L1Error = True Then
             lbL1Status.Text = ErrMsg
         Else
             cmdSyncL1.Enabled = False
