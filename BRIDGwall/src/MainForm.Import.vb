@@ -5,9 +5,6 @@ Partial Friend Class MainForm
 	Inherits System.Windows.Forms.Form
     Private Sub cmdImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdImport.Click
         Dim sVersion As Integer
-        Dim n As Short
-        Dim Lpath As Short
-        Dim nDash As Short
         Dim qProj As Short
         Dim qMod As Short
         Dim pnum As Short
@@ -45,16 +42,6 @@ Partial Friend Class MainForm
         Else
             MyImport = CommonDialog1Open.FileName
         End If
-
-        ' When the loop ends, n is the first character after the last backslash, so "C:\a\b.xlsx"
-        ' gives 6.
-        n = 1
-        Lpath = Len(MyImport)
-        Do
-            nDash = InStr(n, MyImport, "\")
-            If nDash = 0 Then Exit Do
-            n = nDash + 1
-        Loop
 
         '** Open import file for processing
         Me.Hide()
