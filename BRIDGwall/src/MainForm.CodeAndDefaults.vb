@@ -16,7 +16,7 @@ Partial Class MainForm
         Dim OutDir As String
         Dim Msg As String
 
-        InFile = FilePath & "\" & "BRIDGwall Example v" & ModelVersion & ".zip"
+        InFile = ExampleZip()
         OutDir = FilePath
 
         Try
